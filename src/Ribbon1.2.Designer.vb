@@ -1,0 +1,53 @@
+Partial Class Ribbon1
+    Inherits Microsoft.Office.Tools.Ribbon.RibbonBase
+
+    Friend WithEvents Tab1 As Microsoft.Office.Tools.Ribbon.RibbonTab
+    Friend WithEvents Group1 As Microsoft.Office.Tools.Ribbon.RibbonGroup
+    Friend WithEvents mnuremoverowssheet As Microsoft.Office.Tools.Ribbon.RibbonMenu
+    Friend WithEvents Group3 As Microsoft.Office.Tools.Ribbon.RibbonGroup
+    Friend WithEvents mnuremoverowselected As Microsoft.Office.Tools.Ribbon.RibbonMenu
+    Friend WithEvents btnsheetdeleteblankrows As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents btnselecteddeleteblankrows As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents btnselectedatleastblankcell As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents btnsheetdeleteatleastblankcell As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents btncalendarshow As Microsoft.Office.Tools.Ribbon.RibbonToggleButton
+    Friend WithEvents Group4 As Microsoft.Office.Tools.Ribbon.RibbonGroup
+    Friend WithEvents mnuremovecellspacesheet As Microsoft.Office.Tools.Ribbon.RibbonMenu
+    Friend WithEvents btnsheetremovecellspaceleading As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents btnsheetremovecellspacetrailing As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents btnsheetremovecellspacebetweenchars As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents btnsheetremovecellspaceextra As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents mnuremovecellspaceselected As Microsoft.Office.Tools.Ribbon.RibbonMenu
+    Friend WithEvents btnselectedremovecellspaceleading As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents btnselectedremovecellspacetrailing As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents btnselectedremovecellspacebetweenchars As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents btnselectedremovecellspaceextra As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents Menu1 As Microsoft.Office.Tools.Ribbon.RibbonMenu
+    Friend WithEvents Menu2 As Microsoft.Office.Tools.Ribbon.RibbonMenu
+    Friend WithEvents btnallsheetdeleteblankrows As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents btnallsheetdeleteatleastblankcell As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents btnallsheetremovecellspaceleading As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents btnallsheetremovecellspacetrailing As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents btnallsheetremovecellspacebetweenchars As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents btnallsheetremovecellspaceextra As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents btnallsheetdeletecustomvalue As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents btnsheetdeletecustomvalue As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents btnselecteddeletecustomvalue As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents Group5 As Microsoft.Office.Tools.Ribbon.RibbonGroup
+    Friend WithEvents btnrowtocolumn As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents Group6 As Microsoft.Office.Tools.Ribbon.RibbonGroup
+    Friend WithEvents btncommentsassistant As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents btnallsheetshighlightidenticalrows As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents btnsheetdeleteidenticalrows As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents Group7 As Microsoft.Office.Tools.Ribbon.RibbonGroup
+    Friend WithEvents btnmergecells As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents btnsplitcells As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents Group8 As Microsoft.Office.Tools.Ribbon.RibbonGroup
+    Friend WithEvents btnfilter As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents btnclear As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents Group9 As Microsoft.Office.Tools.Ribbon.RibbonGroup
+    Friend WithEvents btnchangecase As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents btnworkarea As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents btnmergesamecells As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Public WithEvents btnreadinglayout As Microsoft.Office.Tools.Ribbon.RibbonToggleButton
+End Class

@@ -1,0 +1,47 @@
+Imports System.IO
+
+
+Public Class frmrowtocol
+
+    Private Sub txtrowtocol_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+        e.Handled = True
+    End Sub
+
+    Private Sub mnuprint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuprint.Click
+        PrintDocument1.PrinterSettings.Copies = 1
+        PrintDocument1.Print()
+
+    End Sub
+
+    Private Sub mnusaveas_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnusaveas.Click
+
+        SaveFileDialog1.DefaultExt = ".txt"
+        SaveFileDialog1.AddExtension = True
+        SaveFileDialog1.Filter = "Text Documents|*.txt"
+
+        Dim x As DialogResult
+        x = SaveFileDialog1.ShowDialog()
+        If x = DialogResult.OK Then
+
+            Dim sw As StreamWriter
+            ' False overwrites any existing file.
+            sw = New StreamWriter(SaveFileDialog1.FileName, False)
+
+            Dim itm As ListViewItem
+            For Each itm In lvrowtocol.Items
+                  ' Pads the first column to 30 characters and the second to 50, left-aligned;
+                  ' longer text is not cut, so it shifts the line. Every item needs at least two
+                  ' subitems.
+                  sw.WriteLine(String.Format("{0,-30}{1,-50}", itm.SubItems(0).Text, itm.SubItems(1).Text))
+            Next
+            sw.Close()
+            FileClose(1)
+        End If
+
+
+    End Sub
+
+    Private Sub frmrowtocol_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Me.TopMost = True
+    End Sub
+End Class
