@@ -315,6 +315,16 @@ continue0:
 
         reg_count_finished = 0
         check_reg()
+        load_custom_buttons()
+    End Sub
+
+    ''' <summary>
+    ''' Rebuilds Menu4's custom format buttons from the registry; the item tagged "donotdelete" stays.
+    ''' </summary>
+    Public Sub load_custom_buttons()
+        For Each item As RibbonControl In Menu4.Items.ToArray()
+            If CStr(item.Tag) <> "donotdelete" Then Menu4.Items.Remove(item)
+        Next
         ' Each value under this key becomes a button in Menu4. The value name becomes Name and
         ' Tag, and the value data becomes the label that RibbonButton_Click parses.
         Dim subkey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\MINERA", False)
