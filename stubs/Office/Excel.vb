@@ -897,6 +897,13 @@ Namespace Microsoft.Office.Interop.Excel
             End Get
         End Property
 
+        ''' <summary>Whether the range's first row is hidden, as a filter leaves it.</summary>
+        Public ReadOnly Property Hidden As Boolean
+            Get
+                Return Sheet.Hidden.Contains(Row)
+            End Get
+        End Property
+
         Public ReadOnly Property Interior As Interior
             Get
                 Return New Interior(Me)
