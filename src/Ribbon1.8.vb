@@ -2,6 +2,8 @@ Imports Microsoft.Office.Tools.Ribbon
 Partial Public Class Ribbon1
     Inherits Microsoft.Office.Tools.Ribbon.RibbonBase
 
+    Dim calendarpane As Microsoft.Office.Tools.CustomTaskPane
+
     ''' <summary>
     ''' Compares the stored key with the board serial. On a mismatch it runs the trial path, which
     ''' either enables the ribbon and starts the timer or, after expiry, stops both.
@@ -134,6 +136,16 @@ Partial Public Class Ribbon1
         On Error Resume Next
         Dim assistant As New frmcellcolorassistant
         assistant.ShowDialog()
+    End Sub
+
+    ''' <summary>
+    ''' Shows the Date Picker (cld) in a task pane beside the sheet while the toggle is checked.
+    ''' </summary>
+    Private Sub btncalendarshow_Click(sender As Object, e As RibbonControlEventArgs) Handles btncalendarshow.Click
+        If calendarpane Is Nothing Then
+            calendarpane = Globals.ThisAddIn.CustomTaskPanes.Add(cld, "Date Picker")
+        End If
+        calendarpane.Visible = btncalendarshow.Checked
     End Sub
 
     Private Sub btnbackup_Click(sender As Object, e As RibbonControlEventArgs) Handles btnbackup.Click

@@ -8,4 +8,77 @@ Public Class DeleteRowsTests
         Assert.Equal({"a|b", "c|"}, Shown(ws))
         Assert.Equal({"x", "y"}, Shown(ws2))
     End Sub
+
+    <Fact>
+    Public Sub AllSheetsAtLeastOneBlankCellDeletesThoseRowsOnEverySheet()
+        Dim ws = Book({"a", "b"}, {"c", Nothing}, {"d", "e"})
+        Dim ws2 As Excel.Worksheet = App.ActiveWorkbook.Worksheets(2)
+        ws2.Range("A1").Value = "x" : ws2.Range("B2").Value = "y" : ws2.Range("A3").Value = "z" : ws2.Range("B3").Value = "w"
+        Click("btnallsheetdeleteatleastblankcell")
+        Assert.Equal({"a|b", "d|e"}, Shown(ws))
+        Assert.Equal({"z|w"}, Shown(ws2))
+        Assert.Equal("Sheet1", CType(App.ActiveSheet, Excel.Worksheet).Name)
+    End Sub
+
+    <Fact>
+    Public Sub AllSheetsCustomValueDeletesRowsHoldingIt()
+        Dim ws = Book({"a", "1"}, {"x", "2"}, {"b", "x"})
+        Dim ws2 As Excel.Worksheet = App.ActiveWorkbook.Worksheets(2)
+        ws2.Range("A1").Value = "x" : ws2.Range("A2").Value = "y"
+        Click("btnallsheetdeletecustomvalue", Typed("x"))
+        Assert.Equal({"a|1"}, Shown(ws))
+        Assert.Equal({"y"}, Shown(ws2))
+    End Sub
+
+    <Fact>
+    Public Sub AllSheetsIdenticalRowsKeepsOneOfEach()
+        Dim ws = Book({"b", 1}, {"a", 2}, {"b", 1})
+        Dim ws2 As Excel.Worksheet = App.ActiveWorkbook.Worksheets(2)
+        ws2.Range("A1").Value = "x" : ws2.Range("A2").Value = "x"
+        Click("btnallsheetshighlightidenticalrows")
+        Assert.Equal({"a|2", "b|1"}, Shown(ws))
+        Assert.Equal({"x"}, Shown(ws2))
+    End Sub
+
+    <Fact>
+    Public Sub CurrentSheetCustomValueDeletesRowsAndCountsThem()
+        Dim ws = Book({"a", "1"}, {"x", "2"}, {"b", "x"})
+        Click("btnsheetdeletecustomvalue", Typed("x"), Ok(Nothing))
+        Assert.Equal({"a|1"}, Shown(ws))
+        Assert.Equal("Number of deleted rows: 2", Said.Last())
+    End Sub
+
+    <Fact>
+    Public Sub CancelledValueBoxLeavesAFullSheetAsItIs()
+        Dim ws = Book({"a", "1"}, {"x", "2"})
+        Click("btnsheetdeletecustomvalue", Typed(Nothing), Ok(Nothing))
+        Assert.Equal({"a|1", "x|2"}, Shown(ws))
+        Assert.Equal("Number of deleted rows: 0", Said.Last())
+    End Sub
+
+    <Fact>
+    Public Sub CurrentSheetIdenticalRowsSortsAndDeletesDuplicates()
+        Dim ws = Book({"Name", "Age"}, {"bob", 2}, {"ann", 3}, {"bob", 2})
+        Click("btnsheetdeleteidenticalrows", Ok(Nothing))
+        Assert.Equal({"Name|Age", "ann|3", "bob|2"}, Shown(ws))
+        Assert.Equal("Number of deleted identical rows: 1", Said.Last())
+    End Sub
+
+    <Fact>
+    Public Sub SelectionCustomValueDeletesOnlyRowsMatchingInsideIt()
+        Dim ws = Book({"x", "a"}, {"b", "x"}, {"c", "d"})
+        ws.Range("B1:B3").Select()
+        Click("btnselecteddeletecustomvalue", Typed("x"), Ok(Nothing))
+        Assert.Equal({"c|d"}, Shown(ws).Skip(1).ToArray())
+        Assert.Equal({"x|a", "c|d"}, Shown(ws))
+    End Sub
+
+    <Fact>
+    Public Sub WholeSheetSelectionIsRefusedAsTooLarge()
+        Dim ws = Book({"x"})
+        ws.Cells.Select()
+        Click("btnselecteddeletecustomvalue", Ok("Too much cells selected"))
+        Assert.Equal({"x"}, Shown(ws))
+        Assert.Equal(Excel.XlMousePointer.xlDefault, App.Cursor)
+    End Sub
 End Class

@@ -63,15 +63,34 @@ Public Module Harness
 
     Public Sub Answering(act As Action, ParamArray answers As Action(Of Form)())
         Dim pending As New Queue(Of Action(Of Form))(answers)
-        Dim seen As New HashSet(Of Form)
+        Dim busy As New HashSet(Of Form)
+        Dim idleSince As New Dictionary(Of Form, Date)
+        Dim failures As New List(Of String)
         Dim timer As New Timer With {.Interval = 50}
         AddHandler timer.Tick, Sub()
-                                   If pending.Count = 0 Then Return
-                                   Dim f = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(x) x.Visible AndAlso x.Modal AndAlso Not seen.Contains(x))
-                                   If f Is Nothing Then Return
-                                   seen.Add(f)
+                                   Dim f = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(x) x.Visible AndAlso x.Modal)
+                                   If f Is Nothing OrElse busy.Contains(f) Then Return
+                                   If pending.Count = 0 Then
+                                       ' A dialog nobody answers is closed, so that a wrong turn fails instead of hanging.
+                                       If Not idleSince.ContainsKey(f) Then idleSince(f) = Date.Now
+                                       If Date.Now - idleSince(f) > TimeSpan.FromSeconds(5) Then
+                                           failures.Add("unanswered dialog: " & f.Text & " " & Message(f))
+                                           f.Close()
+                                       End If
+                                       Return
+                                   End If
+                                   busy.Add(f)
                                    Dim answer = pending.Dequeue()
-                                   f.BeginInvoke(Sub() answer(f))
+                                   f.BeginInvoke(Sub()
+                                                     Try
+                                                         answer(f)
+                                                     Catch ex As Exception
+                                                         failures.Add(ex.Message)
+                                                         f.Close()
+                                                     Finally
+                                                         busy.Remove(f)
+                                                     End Try
+                                                 End Sub)
                                End Sub
         timer.Start()
         Try
@@ -79,12 +98,14 @@ Public Module Harness
         Finally
             timer.Dispose()
         End Try
+        Assert.Empty(failures)
         Assert.True(pending.Count = 0, pending.Count & " dialog(s) never opened")
     End Sub
 
     ''' <summary>The message of a MsgBox, which draws it rather than holding it in a control.</summary>
     Public Function Message(f As Form) As String
-        Return CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f))
+        Dim field = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Return If(field Is Nothing, "", CStr(field.GetValue(f)))
     End Function
 
     Public Function Find(Of T As Control)(f As Form, name As String) As T
@@ -93,14 +114,14 @@ Public Module Harness
 
     ''' <summary>Clicks the button showing this text.</summary>
     Public Function Press(text As String) As Action(Of Form)
-        Return Sub(f) AllControls(f).OfType(Of Button)().First(Function(b) b.Text = text).PerformClick()
+        Return Sub(f) AllControls(f).OfType(Of Button)().First(Function(b) b.Text = text AndAlso b.Visible).PerformClick()
     End Function
 
-    ''' <summary>Answers a MsgBox with OK after checking its title; the message is kept in Said.</summary>
+    ''' <summary>Answers a MsgBox with OK after checking its title (unless Nothing); the message is kept in Said.</summary>
     Public Function Ok(title As String) As Action(Of Form)
         Return Sub(f)
                    Said.Add(Message(f))
-                   Assert.Equal(title, f.Text)
+                   If title IsNot Nothing Then Assert.Equal(title, f.Text)
                    Press("OK")(f)
                End Sub
     End Function
