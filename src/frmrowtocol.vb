@@ -41,6 +41,25 @@ Public Class frmrowtocol
 
     End Sub
 
+    ''' <summary>
+    ''' The next item to print, so that a list longer than a page goes on on the next page.
+    ''' </summary>
+    Dim printline As Integer
+
+    Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
+        ' Each pair is printed as Save As writes it, in a fixed-width font so the columns line up.
+        Dim fnt As New Font(FontFamily.GenericMonospace, 10)
+        Dim y As Single = e.MarginBounds.Top
+        While printline < lvrowtocol.Items.Count AndAlso y + fnt.GetHeight(e.Graphics) <= e.MarginBounds.Bottom
+            Dim itm As ListViewItem = lvrowtocol.Items(printline)
+            e.Graphics.DrawString(String.Format("{0,-30}{1,-50}", itm.SubItems(0).Text, itm.SubItems(1).Text), fnt, Brushes.Black, e.MarginBounds.Left, y)
+            y += fnt.GetHeight(e.Graphics)
+            printline += 1
+        End While
+        e.HasMorePages = printline < lvrowtocol.Items.Count
+        If Not e.HasMorePages Then printline = 0
+    End Sub
+
     Private Sub frmrowtocol_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.TopMost = True
     End Sub

@@ -18,6 +18,14 @@ Public Module Harness
         End Get
     End Property
 
+    ''' <summary>Quits and starts Excel again: a new application and a new start of the add-in.</summary>
+    Public Sub Restart(ParamArray answers As Action(Of Form)())
+        Answering(Sub()
+                      started = Nothing
+                      Dim a = App
+                  End Sub, answers)
+    End Sub
+
     Public ReadOnly Property AddIn As FirstExcelAddIn.ThisAddIn
         Get
             Dim a = App
