@@ -76,9 +76,7 @@ Partial Public Class Ribbon1
         ' Errors are skipped and execution goes on, so the restore steps at the end still run.
         On Error Resume Next
         Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
-        Dim iCount As Integer
         Dim ws As Excel.Worksheet = Globals.ThisAddIn.Application.ActiveSheet
-        iCount = 0
         ' The loop works on Selection, so the used range has to be selected first.
         ws.UsedRange.Select()
         ' Above 1,000,000 cells the sub leaves early. Calculation and screen updating are not
@@ -88,6 +86,16 @@ Partial Public Class Ribbon1
             MsgBox("Please select a smaller range", MsgBoxStyle.Critical, "Too much cells selected")
             Exit Sub
         End If
+        delete_blank_rows_of_selection()
+    End Sub
+
+    ''' <summary>
+    ''' Deletes the entire rows that are blank within the selection and reports how many went.
+    ''' </summary>
+    Sub delete_blank_rows_of_selection()
+        On Error Resume Next
+        Dim iCount As Integer
+        iCount = 0
         ' Manual calculation and no screen updating make the deletes faster. Both are switched
         ' back after the loop.
         Globals.ThisAddIn.Application.Calculation = Excel.XlCalculation.xlCalculationManual

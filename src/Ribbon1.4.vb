@@ -186,6 +186,66 @@ Partial Public Class Ribbon1
         all_sheet_delete_blank_rows()
     End Sub
 
+    Private Sub btnsheetdeleteblankrows_Click(sender As Object, e As RibbonControlEventArgs) Handles btnsheetdeleteblankrows.Click
+        sheet_delete_blank_rows()
+    End Sub
+
+    Private Sub btnselectedremovecellspacebetweenchars_Click(sender As Object, e As RibbonControlEventArgs) Handles btnselectedremovecellspacebetweenchars.Click
+        NoSpaces()
+    End Sub
+
+    ''' <summary>
+    ''' Deletes the entire rows that are blank within the selection, which stays as the user made it.
+    ''' </summary>
+    Private Sub btnselecteddeleteblankrows_Click(sender As Object, e As RibbonControlEventArgs) Handles btnselecteddeleteblankrows.Click
+        Globals.ThisAddIn.Application.Cursor = XlMousePointer.xlWait
+        Try
+            If Globals.ThisAddIn.Application.Selection.rows.count * Globals.ThisAddIn.Application.Selection.columns.count >= 1000000 Then
+                Globals.ThisAddIn.Application.Cursor = XlMousePointer.xlDefault
+                MsgBox("Please select a smaller range", MsgBoxStyle.Critical, "Too much cells selected")
+                Exit Sub
+            End If
+        Catch ex As Exception
+            Globals.ThisAddIn.Application.Cursor = XlMousePointer.xlDefault
+            MsgBox("Please select a smaller range", MsgBoxStyle.Critical, "Too much cells selected")
+            Exit Sub
+        End Try
+        delete_blank_rows_of_selection()
+    End Sub
+
+    Private Sub btnsheetdeleteatleastblankcell_Click(sender As Object, e As RibbonControlEventArgs) Handles btnsheetdeleteatleastblankcell.Click
+        Dim MyWsht As Worksheet = Globals.ThisAddIn.Application.ActiveSheet
+        MyWsht.UsedRange.Select()
+        delete_rows_with_blank_cells()
+    End Sub
+
+    Private Sub btnselectedatleastblankcell_Click(sender As Object, e As RibbonControlEventArgs) Handles btnselectedatleastblankcell.Click
+        delete_rows_with_blank_cells()
+    End Sub
+
+    ''' <summary>
+    ''' Deletes every row of the selection that holds at least one blank cell within it, as the all
+    ''' sheets button does for each sheet's used range.
+    ''' </summary>
+    Private Sub delete_rows_with_blank_cells()
+        ' Error resume next when no cells are found with criteria; MyDeleteRange then stays Nothing.
+        On Error Resume Next
+        Dim MySelection As Range, MyDeleteRange As Range
+        Globals.ThisAddIn.Application.Cursor = XlMousePointer.xlWait
+        Globals.ThisAddIn.Application.Calculation = XlCalculation.xlCalculationManual
+        Globals.ThisAddIn.Application.ScreenUpdating = False
+
+        MySelection = Globals.ThisAddIn.Application.ActiveWindow.Selection
+        MyDeleteRange = MySelection.SpecialCells(XlCellType.xlCellTypeBlanks)
+        If Not MyDeleteRange Is Nothing Then
+            Globals.ThisAddIn.Application.Intersect(MySelection, MyDeleteRange.EntireRow).EntireRow.Delete()
+        End If
+
+        Globals.ThisAddIn.Application.Cursor = XlMousePointer.xlDefault
+        Globals.ThisAddIn.Application.Calculation = XlCalculation.xlCalculationAutomatic
+        Globals.ThisAddIn.Application.ScreenUpdating = True
+    End Sub
+
     ''' <summary>
     ''' On each sheet, deletes every row of the used range that holds at least one blank cell.
     ''' </summary>

@@ -148,6 +148,17 @@ Partial Public Class Ribbon1
         calendarpane.Visible = btncalendarshow.Checked
     End Sub
 
+    ''' <summary>
+    ''' Checking Reading Layout highlights the selected cell at once; unchecking clears it.
+    ''' </summary>
+    Private Sub btnreadinglayout_Click(sender As Object, e As RibbonControlEventArgs) Handles btnreadinglayout.Click
+        If btnreadinglayout.Checked Then
+            Globals.ThisAddIn.show_reading_layout(Globals.ThisAddIn.Application.ActiveWindow.Selection)
+        Else
+            Globals.ThisAddIn.clear_reading_layout()
+        End If
+    End Sub
+
     Private Sub btnbackup_Click(sender As Object, e As RibbonControlEventArgs) Handles btnbackup.Click
         On Error Resume Next
         Dim bak As New frmbackup

@@ -55,4 +55,12 @@ Public Class ClearSpacesTests
         Assert.Equal("y", ws3.Range("B2").Value)
         Assert.Equal(Excel.XlCalculation.xlCalculationAutomatic, App.Calculation)
     End Sub
+
+    <Fact>
+    Public Sub SelectionAllSpacesRemovesEverySpaceOfTheSelectedCells()
+        Dim ws = Book({" a b "}, {" a b "})
+        ws.Range("A1").Select()
+        Click("btnselectedremovecellspacebetweenchars")
+        Assert.Equal({"ab", " a b "}, Shown(ws))
+    End Sub
 End Class

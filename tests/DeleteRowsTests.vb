@@ -81,4 +81,47 @@ Public Class DeleteRowsTests
         Assert.Equal({"x"}, Shown(ws))
         Assert.Equal(Excel.XlMousePointer.xlDefault, App.Cursor)
     End Sub
+
+    <Fact>
+    Public Sub CurrentSheetEntireBlankRowsDeletesThemAndCounts()
+        Dim ws = Book({"a", "b"}, {Nothing, Nothing}, {Nothing, "c"}, {Nothing, Nothing}, {"d", Nothing})
+        Click("btnsheetdeleteblankrows", Ok(Nothing))
+        Assert.Equal({"a|b", "|c", "d|"}, Shown(ws))
+        Assert.Equal("Number of deleted spaces: 2", Said.Last())
+    End Sub
+
+    <Fact>
+    Public Sub CurrentSheetAtLeastOneBlankCellDeletesThoseRows()
+        Dim ws = Book({"a", "b"}, {"c", Nothing}, {"d", "e"})
+        Dim ws2 As Excel.Worksheet = App.ActiveWorkbook.Worksheets(2)
+        ws2.Range("A1").Value = "x" : ws2.Range("B2").Value = "y"
+        Click("btnsheetdeleteatleastblankcell")
+        Assert.Equal({"a|b", "d|e"}, Shown(ws))
+        Assert.Equal({"x|", "|y"}, Shown(ws2))
+    End Sub
+
+    <Fact>
+    Public Sub SelectionEntireBlankRowsLooksOnlyInsideTheSelection()
+        Dim ws = Book({"a", "b", "z"}, {Nothing, Nothing, "z"}, {Nothing, Nothing, Nothing}, {"c", "d", Nothing})
+        ws.Range("A2:B4").Select()
+        Click("btnselecteddeleteblankrows", Ok(Nothing))
+        Assert.Equal({"a|b|z", "c|d|"}, Shown(ws))
+        Assert.Equal("$A$2:$B$4", ws.Application.Selection.Address)
+    End Sub
+
+    <Fact>
+    Public Sub SelectionAtLeastOneBlankCellLooksOnlyInsideTheSelection()
+        Dim ws = Book({"a", Nothing, "z"}, {"b", "c", Nothing}, {Nothing, "d", "z"})
+        ws.Range("A2:B3").Select()
+        Click("btnselectedatleastblankcell")
+        Assert.Equal({"a||z", "b|c|"}, Shown(ws))
+    End Sub
+
+    <Fact>
+    Public Sub WholeColumnSelectionIsTooLargeForBlankRows()
+        Dim ws = Book({"a"}, {Nothing}, {"b"})
+        ws.Range("A:B").Select()
+        Click("btnselecteddeleteblankrows", Ok("Too much cells selected"))
+        Assert.Equal({"a", "", "b"}, Shown(ws))
+    End Sub
 End Class
