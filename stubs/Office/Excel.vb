@@ -16,14 +16,10 @@ Namespace Microsoft.Office.Interop.Excel
 
     Public Enum XlInsertShiftDirection
         xlShiftDown = -4121
-        xlShiftToRight = -4161
     End Enum
 
     Public Enum XlDirection
         xlUp = -4162
-        xlDown = -4121
-        xlToLeft = -4159
-        xlToRight = -4161
     End Enum
 
     Public Enum XlCellType
@@ -43,7 +39,6 @@ Namespace Microsoft.Office.Interop.Excel
     End Enum
 
     Public Enum XlSortOrientation
-        xlSortRows = 2
         xlSortColumns = 1
     End Enum
 
@@ -219,25 +214,12 @@ Namespace Microsoft.Office.Interop.Excel
     End Class
 
     Public Class Workbooks
-        Implements IEnumerable
         Private ReadOnly app As Application
         Private ReadOnly books As New List(Of Workbook)
 
         Friend Sub New(app As Application)
             Me.app = app
         End Sub
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return books.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(Index As Object) As Workbook
-            Get
-                Return If(TypeOf Index Is String, books.First(Function(b) String.Equals(b.Name, Index, StringComparison.OrdinalIgnoreCase)), books(CInt(Index) - 1))
-            End Get
-        End Property
 
         ''' <summary>A new workbook, Sheet1 to Sheet3, made active.</summary>
         Public Function Add(Optional Template As Object = Nothing) As Workbook
@@ -282,10 +264,6 @@ Namespace Microsoft.Office.Interop.Excel
             app.ActiveWorkbook = wb
             app.Changes += 1
             Return wb
-        End Function
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return books.GetEnumerator()
         End Function
     End Class
 
@@ -751,12 +729,6 @@ Namespace Microsoft.Office.Interop.Excel
             End Get
         End Property
 
-        Public ReadOnly Property Worksheet As Worksheet
-            Get
-                Return Sheet
-            End Get
-        End Property
-
         Public ReadOnly Property Row As Integer
             Get
                 Return First.R1
@@ -1173,10 +1145,8 @@ Namespace Microsoft.Office.Interop.Excel
             End Set
         End Property
 
-        Public Property ColorIndex As Object
-            Get
-                Return If(rng.GetFormat("Interior.Color") Is Nothing, CInt(Constants.xlNone), 0)
-            End Get
+        ''' <summary>xlNone takes the fill away.</summary>
+        Public WriteOnly Property ColorIndex As Object
             Set(value As Object)
                 If CInt(value) = Constants.xlNone Then rng.SetFormat("Interior.Color", Nothing)
             End Set
@@ -1264,12 +1234,6 @@ Namespace Microsoft.Office.Interop.Excel
         Public ReadOnly Property Count As Integer
             Get
                 Return list.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(Index As Integer) As Comment
-            Get
-                Return list(Index - 1)
             End Get
         End Property
 

@@ -53,7 +53,6 @@ Namespace Microsoft.Office.Tools
         Public Property Title As String
         Public Property Control As UserControl
         Public Property Visible As Boolean
-        Public Property Width As Integer = 220
     End Class
 
     Public Class CustomTaskPaneCollection
@@ -65,16 +64,6 @@ Namespace Microsoft.Office.Tools
             panes.Add(pane)
             Return pane
         End Function
-
-        Public Function Remove(customTaskPane As CustomTaskPane) As Boolean
-            Return panes.Remove(customTaskPane)
-        End Function
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return panes.Count
-            End Get
-        End Property
 
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
             Return panes.ToList().GetEnumerator()
