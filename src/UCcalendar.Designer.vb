@@ -35,7 +35,7 @@ Partial Class UCcalendar
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.Controls.Add(Me.MonthCalendar1)
         Me.Name = "UCcalendar"
-        Me.Size = New System.Drawing.Size(200, 180)
+        Me.Size = New System.Drawing.Size(250, 200)
         Me.ResumeLayout(False)
 
     End Sub

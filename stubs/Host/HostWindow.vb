@@ -12,7 +12,7 @@ Public Class HostWindow
         .AllowUserToDeleteRows = False, .RowHeadersWidth = 60, .SelectionMode = DataGridViewSelectionMode.CellSelect}
     Private ReadOnly sheetTabs As New ToolStrip With {.Dock = DockStyle.Bottom, .GripStyle = ToolStripGripStyle.Hidden}
     Private ReadOnly statusBar As New StatusStrip()
-    Private ReadOnly panes As New Panel With {.Dock = DockStyle.Right, .Width = 230, .Visible = False}
+    Private ReadOnly panes As New Panel With {.Dock = DockStyle.Right, .Width = 270, .Visible = False}
     Private ReadOnly shownControls As New Dictionary(Of Control, RibbonControl)
     Private ReadOnly notes As New List(Of Label)
     Private ReadOnly tips As New ToolTip()
