@@ -47,7 +47,7 @@ Partial Public Class Ribbon1
             For j = lastcell To selectedrange.Column Step -1
                 ' An empty answer, including Cancel, equals the text of a blank cell. Any row with
                 ' a blank cell in the range is then deleted.
-                If CStr(selectedrange.Cells(i, j).value) = cval Then
+                If CStr(ws.Cells(i, j).value) = cval Then
                     Globals.ThisAddIn.Application.Rows(i).Select()
                     Globals.ThisAddIn.Application.ActiveWindow.Selection.Delete(XlDirection.xlUp)
                     numbdeletedrow = numbdeletedrow + 1
@@ -113,7 +113,7 @@ Partial Public Class Ribbon1
             wnd.ProgressBar1.Maximum = lastrow
             For i = lastrow To selectedrange.Row Step -1
                 For j = lastcell To selectedrange.Column Step -1
-                    If CStr(selectedrange.Cells(i, j).value) = cval Then
+                    If CStr(selectedrange.Worksheet.Cells(i, j).value) = cval Then
                         Globals.ThisAddIn.Application.Rows(i).Select()
                         Globals.ThisAddIn.Application.ActiveWindow.Selection.Delete(XlDirection.xlUp)
                         Exit For
@@ -222,10 +222,10 @@ nxtsheet:
                 ' Row 1 has no row above it, so it is never compared.
                 If i > 1 Then
                     ' Cells are compared right to left with the row above, and the first
-                    ' difference ends the check. Reaching column 1 means every column matched, so
-                    ' the row is deleted.
-                    If CStr(selectedrange.Cells(i, j).value) = CStr(selectedrange.Cells(i - 1, j).value) Then
-                        If j = 1 Then
+                    ' difference ends the check. Reaching the range's first column means every
+                    ' column matched, so the row is deleted.
+                    If CStr(ws.Cells(i, j).value) = CStr(ws.Cells(i - 1, j).value) Then
+                        If j = selectedrange.Column Then
                             Globals.ThisAddIn.Application.Rows(i).Select()
                             Globals.ThisAddIn.Application.ActiveWindow.Selection.Delete(XlDirection.xlUp)
                             numbdeletedrow = numbdeletedrow + 1

@@ -85,13 +85,13 @@ Partial Public Class Ribbon1
             ' has not been checked yet.
             For row = Row_End To Row_Start Step -1
                 ' Columns are compared from right to left, and the first mismatch leaves this
-                ' loop. Reaching column 1 with a match means every column equals the row
-                ' above, so only then is the row deleted.
+                ' loop. Reaching the range's first column with a match means every column
+                ' equals the row above, so only then is the row deleted.
                 For Column = Column_End To Column_Start Step -1
                     ' The first row has no row above to compare with.
                     If row > 1 Then
-                        If CStr(SelectionMax.Cells(row, Column).value) = CStr(SelectionMax.Cells(row - 1, Column).value) Then
-                            If Column = 1 Then
+                        If CStr(SelectionMax.Worksheet.Cells(row, Column).value) = CStr(SelectionMax.Worksheet.Cells(row - 1, Column).value) Then
+                            If Column = Column_Start Then
                                 Globals.ThisAddIn.Application.Rows(row).Select()
                                 Globals.ThisAddIn.Application.ActiveWindow.Selection.Delete(XlDirection.xlUp)
                             End If
@@ -137,7 +137,7 @@ continue0:
         ws = Globals.ThisAddIn.Application.ActiveSheet
         With ws
             With .Range(Globals.ThisAddIn.Application.ActiveWindow.Selection.address)
-                .AutoFilter(.Cells(1, 1).Column, .Text, XlAutoFilterOperator.xlFilterValues)
+                .AutoFilter(.Cells(1, 1).Column - .CurrentRegion.Column + 1, .Text, XlAutoFilterOperator.xlFilterValues)
             End With
         End With
     End Sub

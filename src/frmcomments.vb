@@ -254,7 +254,7 @@ Public Class frmcomments
             For i = 1 To rng.Cells.Count
                 If rng(i).comment Is Nothing Then
                 Else
-                    ws.Cells(i, rng.Column + 1).value = rng(i).comment.text
+                    ws.Cells(rng(i).Row, rng.Column + 1).value = rng(i).comment.text
                 End If
                 wnd.ProgressBar1.Value += 1
                 Call UpdatePBar()

@@ -51,6 +51,15 @@ Public Class CommentsTests
     End Sub
 
     <Fact>
+    Public Sub CommentsIntoCellsStandBesideTheirOwnCells()
+        Dim ws = Book({"Head"}, {"a"}, {"b"}, {"c"})
+        ws.Range("A2").AddComment("two") : ws.Range("A4").AddComment("four")
+        ws.Range("A2:A4").Select()
+        Click("btncommentsassistant", Choosing("chkconvertselectedcommentstocells"))
+        Assert.Equal({"Head|", "a|two", "b|", "c|four"}, Shown(ws))
+    End Sub
+
+    <Fact>
     Public Sub CellsIntoCommentsGoToTheChosenHeadersColumn()
         Dim ws = Book({"Name", "Note"}, {"x", Nothing}, {"y", Nothing})
         ws.Range("A2:A3").Select()

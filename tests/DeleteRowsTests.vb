@@ -118,6 +118,43 @@ Public Class DeleteRowsTests
     End Sub
 
     <Fact>
+    Public Sub AllSheetsAtLeastOneBlankCellLeavesASheetWithoutBlanksWhole()
+        Dim ws = Book({"a", "b"}, {"c", Nothing}, {"d", "e"}, {"f", "g"}, {Nothing, "h"})
+        Dim ws2 As Excel.Worksheet = App.ActiveWorkbook.Worksheets(2)
+        For r = 1 To 5
+            ws2.Cells(r, 1).Value = "x" & r : ws2.Cells(r, 2).Value = "y" & r
+        Next
+        Click("btnallsheetdeleteatleastblankcell")
+        Assert.Equal({"a|b", "d|e", "f|g"}, Shown(ws))
+        Assert.Equal(5, Shown(ws2).Length)
+    End Sub
+
+    ''' <summary>A table whose header stands in B2, with the rows given below it.</summary>
+    Private Shared Function TableAtB2(ParamArray rows As Object()()) As Excel.Worksheet
+        Return Book({New Object() {}}.Concat(rows.Select(Function(r) {Nothing}.Concat(r).ToArray())).ToArray())
+    End Function
+
+    <Fact>
+    Public Sub CustomValueReadsATableThatStartsAtB2()
+        Dim ws = TableAtB2({"Name", "City"}, {"ann", "DEL"}, {"bob", "Rome"})
+        Click("btnsheetdeletecustomvalue", Typed("DEL"), Ok(Nothing))
+        Assert.Equal({"Name|City", "bob|Rome"}, Shown(ws))
+        ws = TableAtB2({"Name", "City"}, {"ann", "DEL"}, {"bob", "Rome"})
+        Click("btnallsheetdeletecustomvalue", Typed("DEL"))
+        Assert.Equal({"Name|City", "bob|Rome"}, Shown(ws))
+    End Sub
+
+    <Fact>
+    Public Sub IdenticalRowsFindsDuplicatesInATableThatStartsAtB2()
+        Dim ws = TableAtB2({"Name", "Age"}, {"bob", 2}, {"ann", 3}, {"bob", 2})
+        Click("btnsheetdeleteidenticalrows", Ok(Nothing))
+        Assert.Equal({"Name|Age", "ann|3", "bob|2"}, Shown(ws))
+        ws = TableAtB2({"Name", "Age"}, {"bob", 2}, {"ann", 3}, {"bob", 2})
+        Click("btnallsheetshighlightidenticalrows")
+        Assert.Equal({"Name|Age", "ann|3", "bob|2"}, Shown(ws))
+    End Sub
+
+    <Fact>
     Public Sub WholeColumnSelectionIsTooLargeForBlankRows()
         Dim ws = Book({"a"}, {Nothing}, {"b"})
         ws.Range("A:B").Select()

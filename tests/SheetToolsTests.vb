@@ -10,6 +10,14 @@ Public Class SheetToolsTests
         Assert.False(ws.Rows(3).Hidden)
     End Sub
 
+    <Fact>
+    Public Sub FilterCountsTheFieldFromATablesFirstColumn()
+        Dim ws = Book({Nothing, "Name", "City"}, {Nothing, "a", "Paris"}, {Nothing, "b", "Rome"}, {Nothing, "c", "Lima"})
+        ws.Range("C2").Select()
+        Click("btnfilter")
+        Assert.Equal({False, False, True, True}, {1, 2, 3, 4}.Select(Function(r) ws.Rows(r).Hidden).ToArray())
+    End Sub
+
     <Theory>
     <InlineData("chktouppercase", "HELLO WORLD-X")>
     <InlineData("chktolowercase", "hello world-x")>

@@ -122,8 +122,20 @@ Namespace Microsoft.Office.Interop.Excel
         Public Property ScreenUpdating As Boolean = True
         Public Property DisplayFormulaBar As Boolean = True
         Public Property DisplayStatusBar As Boolean = True
-        Public Property DisplayCommentIndicator As XlCommentDisplayMode = XlCommentDisplayMode.xlCommentIndicatorOnly
+        Private commentDisplay As XlCommentDisplayMode = XlCommentDisplayMode.xlCommentIndicatorOnly
         Public Property Visible As Boolean
+
+        ''' <summary>How comments show; a change counts as one, so the host redraws.</summary>
+        Public Property DisplayCommentIndicator As XlCommentDisplayMode
+            Get
+                Return commentDisplay
+            End Get
+            Set(value As XlCommentDisplayMode)
+                commentDisplay = value
+                Changes += 1
+            End Set
+        End Property
+
         ''' <summary>Whether the ribbon shows, as SHOW.TOOLBAR("Ribbon", …) last said.</summary>
         Public Property RibbonVisible As Boolean = True
         ''' <summary>Counts every change to a workbook, so the host knows when to redraw.</summary>
@@ -160,6 +172,7 @@ Namespace Microsoft.Office.Interop.Excel
         End Property
 
         Public Function Intersect(Arg1 As Range, Arg2 As Range) As Range
+            If Arg1.Sheet IsNot Arg2.Sheet Then Throw New COMException("Method 'Intersect' of object '_Application' failed")
             Dim areas As New List(Of Rect)
             For Each a In Arg1.Areas
                 For Each b In Arg2.Areas
@@ -741,6 +754,12 @@ Namespace Microsoft.Office.Interop.Excel
             End Get
         End Property
 
+        Public ReadOnly Property Worksheet As Worksheet
+            Get
+                Return Sheet
+            End Get
+        End Property
+
         Public ReadOnly Property Rows As Range
             Get
                 Return New Range(Sheet, Areas, RangeMode.Rows)
@@ -1041,7 +1060,7 @@ Namespace Microsoft.Office.Interop.Excel
         ''' <summary>Filters the block of data around a single cell (or the range itself) on column Field of it: rows below
         ''' the header whose shown text is not Criteria1 are hidden.</summary>
         Public Function AutoFilter(Optional Field As Object = Nothing, Optional Criteria1 As Object = Nothing, Optional [Operator] As XlAutoFilterOperator = XlAutoFilterOperator.xlAnd) As Object
-            Dim region = If(Count = 1, CurrentRegion(), First)
+            Dim region = If(Count = 1, CurrentBlock(), First)
             Dim col = region.C1 + CInt(Field) - 1
             Dim wanted = If(TypeOf Criteria1 Is Array, CType(Criteria1, Array).Cast(Of Object)().Select(Function(x) CStr(x)).ToList(), {CStr(Criteria1)}.ToList())
             For r = region.R1 + 1 To region.R2
@@ -1053,7 +1072,14 @@ Namespace Microsoft.Office.Interop.Excel
             Return True
         End Function
 
-        Private Function CurrentRegion() As Rect
+        ''' <summary>The block of filled cells around the range's first cell, bounded by blank rows and columns.</summary>
+        Public ReadOnly Property CurrentRegion As Range
+            Get
+                Return New Range(Sheet, {CurrentBlock()}.ToList())
+            End Get
+        End Property
+
+        Private Function CurrentBlock() As Rect
             Dim a = New Rect(Row, Column, Row, Column)
             Dim grown = True
             While grown
