@@ -4,8 +4,10 @@
 Public Class frmabout
 
     Private Sub frmabout_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        lbltitle.Text = My.Application.Info.Title
-        lblversion.Text = "Version " & My.Application.Info.Version.ToString()
+        ' My.Application.Info reads the host's program; the add-in's own assembly is read instead.
+        Dim info As New ApplicationServices.AssemblyInfo(GetType(frmabout).Assembly)
+        lbltitle.Text = info.Title
+        lblversion.Text = "Version " & info.Version.ToString()
     End Sub
 
     Private Sub btnok_Click(sender As Object, e As EventArgs) Handles btnok.Click

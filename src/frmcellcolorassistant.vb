@@ -1,7 +1,8 @@
 ''' <summary>
 ''' Custom Cells Format > Add, Edit or Remove Buttons: up to 20 format buttons, kept as values under
 ''' HKEY_CURRENT_USER\Software\MINERA. Value name is the button's Name and Tag; value data is
-''' "caption,fill colour,font name,font colour,size,bold,underline,strikethrough,italic".
+''' "caption,fill colour,font name,font colour,size,bold,underline,strikethrough,italic", each colour as
+''' ColorTranslator.ToHtml writes it (a colour's name or #RRGGBB).
 ''' </summary>
 Public Class frmcellcolorassistant
 
@@ -32,16 +33,12 @@ Public Class frmcellcolorassistant
         lblpreview.Text = txtcaption.Text
         lblpreview.BackColor = fillcolor
         lblpreview.ForeColor = fontcolor
-        lblpreview.Font = FontDialog1.Font
+        lblpreview.Font = FontDialog1.Font.Clone()
     End Sub
-
-    Private Function hex_color(c As Color) As String
-        Return String.Format("{0:X2}{1:X2}{2:X2}", c.R, c.G, c.B)
-    End Function
 
     Private Function button_value() As String
         Dim fnt As Font = FontDialog1.Font
-        Return txtcaption.Text & "," & hex_color(fillcolor) & "," & fnt.Name & "," & hex_color(fontcolor) & "," & fnt.SizeInPoints & "," &
+        Return txtcaption.Text & "," & ColorTranslator.ToHtml(fillcolor) & "," & fnt.Name & "," & ColorTranslator.ToHtml(fontcolor) & "," & fnt.SizeInPoints & "," &
             fnt.Bold & "," & fnt.Underline & "," & fnt.Strikeout & "," & fnt.Italic
     End Function
 
@@ -82,8 +79,8 @@ Public Class frmcellcolorassistant
         If lstbuttons.SelectedIndex < 0 Then Exit Sub
         Dim fields() As String = Split(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\MINERA", names(lstbuttons.SelectedIndex), ""), ",")
         txtcaption.Text = fields(0)
-        fillcolor = ColorTranslator.FromHtml("#" & fields(1))
-        fontcolor = ColorTranslator.FromHtml("#" & fields(3))
+        fillcolor = ColorTranslator.FromHtml(fields(1))
+        fontcolor = ColorTranslator.FromHtml(fields(3))
         Dim style As FontStyle = If(CBool(fields(5)), FontStyle.Bold, 0) Or If(CBool(fields(6)), FontStyle.Underline, 0) Or
             If(CBool(fields(7)), FontStyle.Strikeout, 0) Or If(CBool(fields(8)), FontStyle.Italic, 0)
         FontDialog1.Font = New Font(fields(2), CSng(fields(4)), style)

@@ -8,7 +8,7 @@ Public Class frmregister
         My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Microsoft\DSE", "RK", txtkey.Text)
         Globals.Ribbons.Ribbon1.check_reg()
         If Globals.Ribbons.Ribbon1.reg_completed = 1 Then
-            MsgBox("Thank you for registering Dose for Excel", MsgBoxStyle.Information, "Register")
+            MsgBox("Thank you for registering FirstExcelAddIn", MsgBoxStyle.Information, "Register")
             Me.Close()
         Else
             MsgBox("The key is not valid for this machine", MsgBoxStyle.Critical, "Register")

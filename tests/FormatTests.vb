@@ -25,19 +25,20 @@ Public Class FormatTests
                                       Press("Close")(f)
                                   End Sub)
         Dim value = Stored().Single()
-        Assert.Matches("^btncellcolor1=Hot,FFFF00,[^,]+,000000,11,False,False,False,False$", value)
+        Assert.Matches("^btncellcolor1=Hot,Yellow,[^,]+,Black,11,False,False,False,False$", value)
         Assert.Equal({"btncellcolorsadd=Add, Edit or Remove Buttons", value}, Menu())
     End Sub
 
     <Fact>
     Public Sub AssistantEditsAndRemovesTheSelectedButton()
-        My.Computer.Registry.SetValue(Key, "btncellcolor1", "Old,FF0000,Arial,0000FF,14,True,False,False,False")
+        My.Computer.Registry.SetValue(Key, "btncellcolor1", "Old,#FF0000,Arial,Blue,14,True,False,False,False")
         Click("btncellcolorsadd", Sub(f)
                                       Find(Of ListBox)(f, "lstbuttons").SelectedIndex = 0
                                       Assert.Equal("Old", Find(Of TextBox)(f, "txtcaption").Text)
                                       Find(Of TextBox)(f, "txtcaption").Text = "New"
                                       Press("Edit")(f)
-                                      Assert.StartsWith("btncellcolor1=New,FF0000,", Stored().Single())
+                                      Dim fields = Stored().Single().Split(","c)
+                                      Assert.Equal({"btncellcolor1=New", "FFFF0000"}, {fields(0), Drawing.ColorTranslator.FromHtml(fields(1)).ToArgb().ToString("X")})
                                       Assert.StartsWith("btncellcolor1=New,", Menu()(1))
                                       Find(Of ListBox)(f, "lstbuttons").SelectedIndex = 0
                                       Press("Remove")(f)
@@ -45,6 +46,58 @@ Public Class FormatTests
                                   End Sub)
         Assert.Empty(Stored())
         Assert.Equal({"btncellcolorsadd=Add, Edit or Remove Buttons"}, Menu())
+    End Sub
+
+    ''' <summary>The assistant's form while it is open.</summary>
+    Private Shared Function Assistant() As Form
+        Return Application.OpenForms.OfType(Of FirstExcelAddIn.frmcellcolorassistant)().Single()
+    End Function
+
+    <Fact>
+    Public Sub AnotherFontFromTheDialogKeepsThePreviewDrawableAndGoesIntoTheButton()
+        Book()
+        Dim chosen As String = Nothing
+        ' The longest list is the font names; picking another name replaces the dialog's font while the preview,
+        ' behind the dialog, still shows the one picked before.
+        Dim picking As Action(Of Form) = Sub(d)
+                                             Dim names = AllControls(d).OfType(Of ListBox)().OrderBy(Function(l) l.Items.Count).Last()
+                                             names.SelectedIndex = If(names.SelectedIndex = 0, 1, 0)
+                                             chosen = CStr(names.SelectedItem)
+                                             Dim preview = Find(Of Label)(Assistant(), "lblpreview")
+                                             preview.DrawToBitmap(New Drawing.Bitmap(preview.Width, preview.Height), preview.ClientRectangle)
+                                             Press("OK")(d)
+                                         End Sub
+        Click("btncellcolorsadd", Sub(f)
+                                      Find(Of TextBox)(f, "txtcaption").Text = "Hot"
+                                      Press("Font...")(f)
+                                  End Sub, picking, Press("Font..."), picking,
+              Sub(f)
+                  Press("Add")(f)
+                  Assert.Equal(chosen, Find(Of Label)(f, "lblpreview").Font.Name)
+                  Press("Close")(f)
+              End Sub)
+        Assert.Equal(chosen, Stored().Single().Split(","c)(2))
+    End Sub
+
+    <Fact>
+    Public Sub AFillOfDigitsOnlyFromTheColorDialogPaintsThatColour()
+        Dim ws = Book({"a"})
+        Click("btncellcolorsadd", Press("Fill Color..."),
+              Sub(d)
+                  ' Red, green and blue follow hue, saturation and luminance; the dialog reads a box after a key press in it.
+                  For Each box In AllControls(d).OfType(Of TextBox)().Skip(3)
+                      GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(box, {New KeyPressEventArgs("8"c)})
+                      box.Text = "128"
+                  Next
+                  Press("OK")(d)
+              End Sub,
+              Sub(f)
+                  Press("Add")(f)
+                  Press("Close")(f)
+              End Sub)
+        ws.Range("A1").Select()
+        Click("btncellcolor1")
+        Assert.Equal(CDbl(&H808080), ws.Range("A1").Interior.Color)
     End Sub
 
     <Fact>

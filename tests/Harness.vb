@@ -100,11 +100,15 @@ Public Module Harness
                                                      End Try
                                                  End Sub)
                                End Sub
+        ' An error while a window draws itself or handles an event fails the test instead of stopping the run.
+        Dim crashed As Threading.ThreadExceptionEventHandler = Sub(s, e) failures.Add(e.Exception.Message)
+        AddHandler Application.ThreadException, crashed
         timer.Start()
         Try
             act()
         Finally
             timer.Dispose()
+            RemoveHandler Application.ThreadException, crashed
         End Try
         Assert.Empty(failures)
         Assert.True(pending.Count = 0, pending.Count & " dialog(s) never opened")

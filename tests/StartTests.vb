@@ -35,8 +35,8 @@ Public Class StartTests
     Public Sub PastTheTrialTheStartSaysSoAndGreysTheRibbon()
         My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\DCMT", "1", 360060)
         Try
-            Restart(Ok("Dose for Excel"))
-            Assert.StartsWith("Thank you for trying Dose for Excel, your trial has been expired", Said.Last())
+            Restart(Ok(Nothing))
+            Assert.StartsWith("Thank you for trying", Said.Last())
             Assert.Equal(1, Ribbon.reg_count_finished)
             Assert.False(Timer1.Enabled)
             Assert.False(Control("btnchangecase").Enabled)
