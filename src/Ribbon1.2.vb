@@ -25,7 +25,7 @@ Partial Public Class Ribbon1
         Dim firstCell As Excel.Range = ws.Range("A1")
         firstCell.EntireRow.Insert(Excel.XlInsertShiftDirection.xlShiftDown)
         Dim sumCell As Excel.Range = ws.Range("A1")
-        sumCell.Value = "sum(B:B)"
+        sumCell.Value = "=sum(B:B)"
     End Sub
 
     Public Sub GetColA_LastRow()
@@ -133,7 +133,7 @@ Partial Public Class Ribbon1
         Globals.ThisAddIn.Application.Calculation = Excel.XlCalculation.xlCalculationManual
         Globals.ThisAddIn.Application.ScreenUpdating = False
         Dim i As Long, j As Long
-        For i = 1 To Globals.ThisAddIn.Application.ActiveWorkbook.Sheets.Count
+        For i = 1 To Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets.Count
             ' Each sheet is selected by name so that Selection points at that sheet's used range.
             Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(i).Name).select()
             Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(i).Name).UsedRange.Select()
@@ -172,9 +172,10 @@ Partial Public Class Ribbon1
     Public Sub NoSpaces()
         Dim cell As Excel.Range
         For Each cell In Globals.ThisAddIn.Application.Selection.Cells
-            ' Only the ordinary space character is removed. Writing Value replaces any formula
-            ' with its text result.
-            cell.Value = Replace(cell.Value, " ", "")
+            ' Only the ordinary space character is removed. Only a cell whose text holds a space is
+            ' written back, so other cells keep their type; writing Value replaces a formula with its
+            ' text result.
+            If CStr(cell.Value) <> Replace(cell.Value, " ", "") Then cell.Value = Replace(cell.Value, " ", "")
         Next
     End Sub
 End Class

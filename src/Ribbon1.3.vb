@@ -12,7 +12,8 @@ Partial Public Class Ribbon1
         Dim total_del_cellspaces As Integer = 0
         Dim ma_RangeDel As Excel.Range
         Dim ma_currval As String = ""
-        
+        Dim ma_newval As String = ""
+
         Globals.ThisAddIn.Application.Cursor = XlMousePointer.xlWait
 
 
@@ -41,9 +42,11 @@ Partial Public Class Ribbon1
         Globals.ThisAddIn.Application.ScreenUpdating = False
 
         ' This loop only probes for constant cells. SpecialCells throws when nothing matches, and
-        ' that lands in the catch below. It stops after the first cell.
+        ' that lands in the catch below. It stops after the first cell. On a single cell SpecialCells
+        ' searches the whole used range, so the result is cut to the selection; when nothing of it
+        ' is left, the loop fails on Nothing and lands in the catch as well.
         Try
-            For Each ma_RangeDel In Globals.ThisAddIn.Application.Selection.Cells.SpecialCells(XlCellType.xlCellTypeConstants)
+            For Each ma_RangeDel In Globals.ThisAddIn.Application.Intersect(Globals.ThisAddIn.Application.Selection, Globals.ThisAddIn.Application.Selection.Cells.SpecialCells(XlCellType.xlCellTypeConstants))
                 Exit For
             Next
         Catch ex As Exception
@@ -62,35 +65,40 @@ Partial Public Class Ribbon1
 
         ' The maximum is the same constant-cell count the loop walks, so adding one per cell ends
         ' exactly at the maximum.
-        wnd.ProgressBar1.Maximum = Globals.ThisAddIn.Application.Selection.Cells.SpecialCells(XlCellType.xlCellTypeConstants).count
+        wnd.ProgressBar1.Maximum = Globals.ThisAddIn.Application.Intersect(Globals.ThisAddIn.Application.Selection, Globals.ThisAddIn.Application.Selection.Cells.SpecialCells(XlCellType.xlCellTypeConstants)).count
 
-        For Each ma_RangeDel In Globals.ThisAddIn.Application.Selection.Cells.SpecialCells(XlCellType.xlCellTypeConstants)
+        ' A cell write that Excel refuses still passes through Finally, which restores the settings
+        ' and hides the progress window before the error goes on.
+        Try
+            For Each ma_RangeDel In Globals.ThisAddIn.Application.Intersect(Globals.ThisAddIn.Application.Selection, Globals.ThisAddIn.Application.Selection.Cells.SpecialCells(XlCellType.xlCellTypeConstants))
 
-            ' The original value is kept as a string so that a change can be detected after the
-            ' rewrites below.
-            ma_currval = ma_RangeDel.Value
-            ' Each pass reads the cell back, trims leading and trailing spaces, and replaces space
-            ' runs with one space, longest pattern first. A run of 9 spaces becomes 5 after the
-            ' five-space pass (5+4 to 1+4), then 2 after the four-space pass, then 1 after the
-            ' two-space pass.
-            ma_RangeDel.Value = Globals.ThisAddIn.Application.WorksheetFunction.Substitute(Trim(ma_RangeDel.Value), "     ", " ")
-            ma_RangeDel.Value = Globals.ThisAddIn.Application.WorksheetFunction.Substitute(Trim(ma_RangeDel.Value), "    ", " ")
-            ma_RangeDel.Value = Globals.ThisAddIn.Application.WorksheetFunction.Substitute(Trim(ma_RangeDel.Value), "   ", " ")
-            ma_RangeDel.Value = Globals.ThisAddIn.Application.WorksheetFunction.Substitute(Trim(ma_RangeDel.Value), "  ", " ")
-            ' The total counts cells whose text changed, not individual spaces removed.
-            If ma_currval <> CStr(ma_RangeDel.Value) Then
-                total_del_cellspaces = total_del_cellspaces + 1
-            End If
-            wnd.ProgressBar1.Value += 1
-            UpdatePBar()
-        Next
-
-        Globals.ThisAddIn.Application.Cursor = XlMousePointer.xlDefault
-        Globals.ThisAddIn.Application.Calculation = Excel.XlCalculation.xlCalculationAutomatic
-        Globals.ThisAddIn.Application.ScreenUpdating = True
-        wnd.Hide()
-        ' Resetting the value lets the shared window start from zero on the next command.
-        wnd.ProgressBar1.Value = 0
+                ' The original value is kept as a string so that a change can be detected after the
+                ' passes below.
+                ma_currval = ma_RangeDel.Value
+                ' Each pass trims leading and trailing spaces, and replaces space runs with one
+                ' space, longest pattern first. A run of 9 spaces becomes 5 after the five-space pass
+                ' (5+4 to 1+4), then 2 after the four-space pass, then 1 after the two-space pass.
+                ma_newval = Globals.ThisAddIn.Application.WorksheetFunction.Substitute(Trim(ma_currval), "     ", " ")
+                ma_newval = Globals.ThisAddIn.Application.WorksheetFunction.Substitute(Trim(ma_newval), "    ", " ")
+                ma_newval = Globals.ThisAddIn.Application.WorksheetFunction.Substitute(Trim(ma_newval), "   ", " ")
+                ma_newval = Globals.ThisAddIn.Application.WorksheetFunction.Substitute(Trim(ma_newval), "  ", " ")
+                ' Only a cell whose text changed is written back, so the others keep their text and
+                ' type. The total counts those cells, not individual spaces removed.
+                If ma_currval <> ma_newval Then
+                    ma_RangeDel.Value = ma_newval
+                    total_del_cellspaces = total_del_cellspaces + 1
+                End If
+                wnd.ProgressBar1.Value += 1
+                UpdatePBar()
+            Next
+        Finally
+            Globals.ThisAddIn.Application.Cursor = XlMousePointer.xlDefault
+            Globals.ThisAddIn.Application.Calculation = Excel.XlCalculation.xlCalculationAutomatic
+            Globals.ThisAddIn.Application.ScreenUpdating = True
+            wnd.Hide()
+            ' Resetting the value lets the shared window start from zero on the next command.
+            wnd.ProgressBar1.Value = 0
+        End Try
 
         MsgBox("Number of deleted cell spaces: " & total_del_cellspaces)
     End Sub
@@ -103,9 +111,9 @@ Partial Public Class Ribbon1
 
         Globals.ThisAddIn.Application.Cursor = XlMousePointer.xlWait
 
-        my_worksheet = Globals.ThisAddIn.Application.ActiveSheet
-        ma_RangeDel = my_worksheet.Range(Globals.ThisAddIn.Application.ActiveWindow.Selection.address)
         Try
+            my_worksheet = Globals.ThisAddIn.Application.ActiveSheet
+            ma_RangeDel = my_worksheet.Range(Globals.ThisAddIn.Application.ActiveWindow.Selection.address)
             If Globals.ThisAddIn.Application.Selection.rows.count * Globals.ThisAddIn.Application.Selection.columns.count <= 1000000 Then
             End If
             If Globals.ThisAddIn.Application.Selection.rows.count * Globals.ThisAddIn.Application.Selection.columns.count >= 1000000 Then
@@ -127,7 +135,7 @@ Partial Public Class Ribbon1
         Try
             ' SpecialCells throws when the selection holds no constant cells. That sends control
             ' to the catch with the "No cells were found" message.
-            For Each ma_RangeDel In Globals.ThisAddIn.Application.Selection.Cells.SpecialCells(XlCellType.xlCellTypeConstants)
+            For Each ma_RangeDel In Globals.ThisAddIn.Application.Intersect(Globals.ThisAddIn.Application.Selection, Globals.ThisAddIn.Application.Selection.Cells.SpecialCells(XlCellType.xlCellTypeConstants))
                 Exit For
             Next
         Catch ex As Exception
@@ -140,25 +148,28 @@ Partial Public Class Ribbon1
 
 
         wnd.Show()
-        wnd.ProgressBar1.Maximum = Globals.ThisAddIn.Application.Selection.Cells.SpecialCells(XlCellType.xlCellTypeConstants).count
+        wnd.ProgressBar1.Maximum = Globals.ThisAddIn.Application.Intersect(Globals.ThisAddIn.Application.Selection, Globals.ThisAddIn.Application.Selection.Cells.SpecialCells(XlCellType.xlCellTypeConstants)).count
 
-        For Each ma_RangeDel In Globals.ThisAddIn.Application.Selection.Cells.SpecialCells(XlCellType.xlCellTypeConstants)
-            ma_currval = ma_RangeDel.Value
-            ' LTrim removes only leading spaces, so inner and trailing spaces stay.
-            ma_RangeDel.Value = LTrim(ma_RangeDel.Value)
-            If ma_currval <> CStr(ma_RangeDel.Value) Then
-                total_del_cellspaces = total_del_cellspaces + 1
-            End If
+        Try
+            For Each ma_RangeDel In Globals.ThisAddIn.Application.Intersect(Globals.ThisAddIn.Application.Selection, Globals.ThisAddIn.Application.Selection.Cells.SpecialCells(XlCellType.xlCellTypeConstants))
+                ma_currval = ma_RangeDel.Value
+                ' LTrim removes only leading spaces, so inner and trailing spaces stay. Only a
+                ' changed cell is written back, so the others keep their text and type.
+                If ma_currval <> LTrim(ma_currval) Then
+                    ma_RangeDel.Value = LTrim(ma_currval)
+                    total_del_cellspaces = total_del_cellspaces + 1
+                End If
 
-            wnd.ProgressBar1.Value += 1
-            UpdatePBar()
-        Next
-
-        Globals.ThisAddIn.Application.Cursor = XlMousePointer.xlDefault
-        Globals.ThisAddIn.Application.Calculation = Excel.XlCalculation.xlCalculationAutomatic
-        Globals.ThisAddIn.Application.ScreenUpdating = True
-        wnd.Hide()
-        wnd.ProgressBar1.Value = 0
+                wnd.ProgressBar1.Value += 1
+                UpdatePBar()
+            Next
+        Finally
+            Globals.ThisAddIn.Application.Cursor = XlMousePointer.xlDefault
+            Globals.ThisAddIn.Application.Calculation = Excel.XlCalculation.xlCalculationAutomatic
+            Globals.ThisAddIn.Application.ScreenUpdating = True
+            wnd.Hide()
+            wnd.ProgressBar1.Value = 0
+        End Try
         MsgBox("Number of deleted spaces: " & total_del_cellspaces)
         total_del_cellspaces = 0
 
@@ -191,7 +202,7 @@ Partial Public Class Ribbon1
         Globals.ThisAddIn.Application.ScreenUpdating = False
 
         Try
-            For Each ma_RangeDel In Globals.ThisAddIn.Application.Selection.Cells.SpecialCells(XlCellType.xlCellTypeConstants)
+            For Each ma_RangeDel In Globals.ThisAddIn.Application.Intersect(Globals.ThisAddIn.Application.Selection, Globals.ThisAddIn.Application.Selection.Cells.SpecialCells(XlCellType.xlCellTypeConstants))
                 Exit For
             Next
         Catch ex As Exception
@@ -204,26 +215,29 @@ Partial Public Class Ribbon1
 
 
         wnd.Show()
-        wnd.ProgressBar1.Maximum = Globals.ThisAddIn.Application.Selection.Cells.SpecialCells(XlCellType.xlCellTypeConstants).count
+        wnd.ProgressBar1.Maximum = Globals.ThisAddIn.Application.Intersect(Globals.ThisAddIn.Application.Selection, Globals.ThisAddIn.Application.Selection.Cells.SpecialCells(XlCellType.xlCellTypeConstants)).count
 
-        For Each ma_RangeDel In Globals.ThisAddIn.Application.Selection.Cells.SpecialCells(XlCellType.xlCellTypeConstants)
-            ma_currval = ma_RangeDel.Value
-            ' RTrim removes only trailing spaces, so leading and inner spaces stay.
-            ma_RangeDel.Value = RTrim(ma_RangeDel.Value)
-            If ma_currval <> CStr(ma_RangeDel.Value) Then
-                total_del_cellspaces = total_del_cellspaces + 1
-            End If
+        Try
+            For Each ma_RangeDel In Globals.ThisAddIn.Application.Intersect(Globals.ThisAddIn.Application.Selection, Globals.ThisAddIn.Application.Selection.Cells.SpecialCells(XlCellType.xlCellTypeConstants))
+                ma_currval = ma_RangeDel.Value
+                ' RTrim removes only trailing spaces, so leading and inner spaces stay. Only a
+                ' changed cell is written back, so the others keep their text and type.
+                If ma_currval <> RTrim(ma_currval) Then
+                    ma_RangeDel.Value = RTrim(ma_currval)
+                    total_del_cellspaces = total_del_cellspaces + 1
+                End If
 
 
-            wnd.ProgressBar1.Value += 1
-            UpdatePBar()
-        Next
-
-        Globals.ThisAddIn.Application.Cursor = XlMousePointer.xlDefault
-        Globals.ThisAddIn.Application.Calculation = Excel.XlCalculation.xlCalculationAutomatic
-        Globals.ThisAddIn.Application.ScreenUpdating = True
-        wnd.Hide()
-        wnd.ProgressBar1.Value = 0
+                wnd.ProgressBar1.Value += 1
+                UpdatePBar()
+            Next
+        Finally
+            Globals.ThisAddIn.Application.Cursor = XlMousePointer.xlDefault
+            Globals.ThisAddIn.Application.Calculation = Excel.XlCalculation.xlCalculationAutomatic
+            Globals.ThisAddIn.Application.ScreenUpdating = True
+            wnd.Hide()
+            wnd.ProgressBar1.Value = 0
+        End Try
         MsgBox("Number of deleted spaces: " & total_del_cellspaces)
 
 
@@ -264,8 +278,9 @@ Partial Public Class Ribbon1
         For Each ma_RangeDel In Globals.ThisAddIn.Application.Selection.Cells.SpecialCells(XlCellType.xlCellTypeConstants)
 
             ma_currval = ma_RangeDel.Value
-            ma_RangeDel.Value = LTrim(ma_RangeDel.Value)
-            If ma_currval <> CStr(ma_RangeDel.Value) Then
+            ' Only a changed cell is written back, so the others keep their text and type.
+            If ma_currval <> LTrim(ma_currval) Then
+                ma_RangeDel.Value = LTrim(ma_currval)
                 total_del_cellspaces = total_del_cellspaces + 1
             End If
 

@@ -51,12 +51,12 @@ Partial Public Class Ribbon1
 
         For Each cll In Globals.ThisAddIn.Application.Selection.Cells.SpecialCells(XlCellType.xlCellTypeConstants)
             ' Keeps the old text so the counter counts changed cells, not spaces. For example, "ab
-            ' " becomes "ab" and adds 1, not 3.
+            ' " becomes "ab" and adds 1, not 3. Only a changed cell is written back, so the others
+            ' keep their text and type.
             staring = cll.Value
-            cll.Value = RTrim(cll.Value)
-            'If the above changed the cell content then increment counter
+            'If the trim changes the cell content then write it and increment counter
 
-            If (staring <> CStr(cll.Value)) Then dblDel = dblDel + 1
+            If (staring <> RTrim(staring)) Then cll.Value = RTrim(staring) : dblDel = dblDel + 1
             wnd.ProgressBar1.Value = wnd.ProgressBar1.Value + 1
             Call UpdatePBar()
         Next
@@ -104,9 +104,8 @@ Partial Public Class Ribbon1
         For Each cll In Globals.ThisAddIn.Application.Selection.Cells.SpecialCells(XlCellType.xlCellTypeConstants)
             staring = cll.Value
             ' Also removes spaces between words, so "a b c" becomes "abc".
-            cll.Value = Replace(cll.Value, " ", "")
-            'If the above changed the cell content then increment counter
-            If (staring <> CStr(cll.Value)) Then dblDel = dblDel + 1
+            'If that changes the cell content then write it and increment counter
+            If (staring <> Replace(staring, " ", "")) Then cll.Value = Replace(staring, " ", "") : dblDel = dblDel + 1
             wnd.ProgressBar1.Value = wnd.ProgressBar1.Value + 1
             Call UpdatePBar()
         Next
@@ -133,6 +132,7 @@ Partial Public Class Ribbon1
         Dim MyWsht As Worksheet
         Dim cll As Range
         Dim staring As String = ""
+        Dim cleaned As String = ""
         Globals.ThisAddIn.Application.Cursor = XlMousePointer.xlWait
 
         MyWsht = Globals.ThisAddIn.Application.ActiveSheet
@@ -156,13 +156,13 @@ Partial Public Class Ribbon1
             ' Runs are replaced longest first, trimming before each pass. For example, seven
             ' spaces become three after the five-space pass, the four-space pass finds nothing,
             ' and the three-space pass leaves one.
-            cll.Value = Globals.ThisAddIn.Application.WorksheetFunction.Substitute(Trim(cll.Value), "     ", " ")
-            cll.Value = Globals.ThisAddIn.Application.WorksheetFunction.Substitute(Trim(cll.Value), "    ", " ")
-            cll.Value = Globals.ThisAddIn.Application.WorksheetFunction.Substitute(Trim(cll.Value), "   ", " ")
-            cll.Value = Globals.ThisAddIn.Application.WorksheetFunction.Substitute(Trim(cll.Value), "  ", " ")
+            cleaned = Globals.ThisAddIn.Application.WorksheetFunction.Substitute(Trim(staring), "     ", " ")
+            cleaned = Globals.ThisAddIn.Application.WorksheetFunction.Substitute(Trim(cleaned), "    ", " ")
+            cleaned = Globals.ThisAddIn.Application.WorksheetFunction.Substitute(Trim(cleaned), "   ", " ")
+            cleaned = Globals.ThisAddIn.Application.WorksheetFunction.Substitute(Trim(cleaned), "  ", " ")
 
-            'If the above changed the cell content then increment counter
-            If (staring <> CStr(cll.Value)) Then dblDel = dblDel + 1
+            'If the above changed the cell content then write it and increment counter
+            If (staring <> cleaned) Then cll.Value = cleaned : dblDel = dblDel + 1
 
             wnd.ProgressBar1.Value = wnd.ProgressBar1.Value + 1
             Call UpdatePBar()
@@ -266,7 +266,7 @@ Partial Public Class Ribbon1
 
         Globals.ThisAddIn.Application.ScreenUpdating = False
 
-        For CurrentSheet = 1 To Globals.ThisAddIn.Application.ActiveWorkbook.Sheets.Count
+        For CurrentSheet = 1 To Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets.Count
 
             Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(CurrentSheet).Select()
 
@@ -318,7 +318,7 @@ Partial Public Class Ribbon1
         Globals.ThisAddIn.Application.Calculation = XlCalculation.xlCalculationManual
         Globals.ThisAddIn.Application.ScreenUpdating = False
 
-        For CurrentSheet = 1 To Globals.ThisAddIn.Application.ActiveWorkbook.Sheets.Count
+        For CurrentSheet = 1 To Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets.Count
             Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(CurrentSheet).Name).Select()
             Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(CurrentSheet).Name).UsedRange.Select()
 
@@ -337,7 +337,8 @@ Partial Public Class Ribbon1
             wnd.ProgressBar1.Maximum = Globals.ThisAddIn.Application.Selection.Cells.SpecialCells(XlCellType.xlCellTypeConstants).count
 
             For Each Cell In Globals.ThisAddIn.Application.Selection.Cells.SpecialCells(XlCellType.xlCellTypeConstants)
-                Cell.Value = LTrim(Cell.Value)
+                ' Only a changed cell is written back, so the others keep their text and type.
+                If CStr(Cell.Value) <> LTrim(Cell.Value) Then Cell.Value = LTrim(Cell.Value)
                 wnd.ProgressBar1.Value = wnd.ProgressBar1.Value + 1
                 Call UpdatePBar()
 

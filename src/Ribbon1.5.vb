@@ -25,7 +25,7 @@ Partial Public Class Ribbon1
         Globals.ThisAddIn.Application.Calculation = Excel.XlCalculation.xlCalculationManual
         Globals.ThisAddIn.Application.ScreenUpdating = False
 
-        For I As Long = 1 To Globals.ThisAddIn.Application.ActiveWorkbook.Sheets.Count
+        For I As Long = 1 To Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets.Count
             ' The sheet and its used range are selected because the code below reads from
             ' Selection.
             Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(I).Name).select
@@ -43,7 +43,8 @@ Partial Public Class Ribbon1
             ' Only cells holding constants are visited, so formulas are left as they are.
             wnd.ProgressBar1.maximum = Globals.ThisAddIn.Application.Selection.Cells.SpecialCells(XlCellType.xlCellTypeConstants).count
             For Each O In Globals.ThisAddIn.Application.Selection.Cells.SpecialCells(XlCellType.xlCellTypeConstants)
-                O.value = RTrim(O.Value)
+                ' Only a changed cell is written back, so the others keep their text and type.
+                If CStr(O.Value) <> RTrim(O.Value) Then O.value = RTrim(O.Value)
                 wnd.ProgressBar1.Value = wnd.ProgressBar1.Value + 1
                 updatePBar()
             Next
@@ -77,7 +78,7 @@ Salta:
         Globals.ThisAddIn.Application.Calculation = Excel.XlCalculation.xlCalculationManual
         Globals.ThisAddIn.Application.ScreenUpdating = False
 
-        For I As Long = 1 To Globals.ThisAddIn.Application.ActiveWorkbook.Sheets.Count
+        For I As Long = 1 To Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets.Count
             Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(I).Name).select
             Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(I).Name).UsedRange.Select
             Dim X As Range
@@ -91,8 +92,9 @@ Salta:
             wnd.Text = Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(I).Name
             wnd.ProgressBar1.maximum = Globals.ThisAddIn.Application.Selection.Cells.SpecialCells(XlCellType.xlCellTypeConstants).count
             For Each X In Globals.ThisAddIn.Application.Selection.Cells.SpecialCells(XlCellType.xlCellTypeConstants)
-                ' Every space is removed, so "a b  c" becomes "abc".
-                X.value = Replace(X.Value, " ", "")
+                ' Every space is removed, so "a b  c" becomes "abc". Only a changed cell is written
+                ' back, so the others keep their text and type.
+                If CStr(X.Value) <> Replace(X.Value, " ", "") Then X.value = Replace(X.Value, " ", "")
                 wnd.ProgressBar1.Value = wnd.ProgressBar1.Value + 1
                 updatePBar()
             Next
@@ -115,13 +117,14 @@ Salta:
     Private Sub btnallsheetremovecellspaceextra_Click(sender As Object, e As RibbonControlEventArgs) Handles btnallsheetremovecellspaceextra.Click
 
         On Error Resume Next
+        Dim cleaned As String
         Globals.ThisAddIn.Application.Cursor = XlMousePointer.xlWait
         Dim asheet As Worksheet = Globals.ThisAddIn.Application.ActiveSheet()
         Dim y As String = asheet.Name
         Globals.ThisAddIn.Application.Calculation = Excel.XlCalculation.xlCalculationManual
         Globals.ThisAddIn.Application.ScreenUpdating = False
 
-        For I As Long = 1 To Globals.ThisAddIn.Application.ActiveWorkbook.Sheets.Count
+        For I As Long = 1 To Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets.Count
             Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(I).Name).select
             Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(I).Name).UsedRange.Select
             Dim X As Range
@@ -138,11 +141,13 @@ Salta:
             For Each X In Globals.ThisAddIn.Application.Selection.Cells.SpecialCells(XlCellType.xlCellTypeConstants)
                 ' Longer runs are replaced first to cut the number of passes, and Trim also drops
                 ' leading and trailing spaces. For "a" plus 9 spaces plus "b", the run goes 9 to
-                ' 5, then 2, then 1.
-                X.value = Globals.ThisAddIn.Application.WorksheetFunction.Substitute(Trim(X.Value), "     ", " ")
-                X.value = Globals.ThisAddIn.Application.WorksheetFunction.Substitute(Trim(X.Value), "    ", " ")
-                X.value = Globals.ThisAddIn.Application.WorksheetFunction.Substitute(Trim(X.Value), "   ", " ")
-                X.value = Globals.ThisAddIn.Application.WorksheetFunction.Substitute(Trim(X.Value), "  ", " ")
+                ' 5, then 2, then 1. Only a changed cell is written back, so the others keep their
+                ' text and type.
+                cleaned = Globals.ThisAddIn.Application.WorksheetFunction.Substitute(Trim(X.Value), "     ", " ")
+                cleaned = Globals.ThisAddIn.Application.WorksheetFunction.Substitute(Trim(cleaned), "    ", " ")
+                cleaned = Globals.ThisAddIn.Application.WorksheetFunction.Substitute(Trim(cleaned), "   ", " ")
+                cleaned = Globals.ThisAddIn.Application.WorksheetFunction.Substitute(Trim(cleaned), "  ", " ")
+                If CStr(X.Value) <> cleaned Then X.value = cleaned
                 wnd.ProgressBar1.Value = wnd.ProgressBar1.Value + 1
                 updatePBar()
             Next
@@ -218,8 +223,8 @@ Salta:
         For jjj = jj To ii Step -1
             For iii = c To cc Step -1
                 ' CStr turns each cell value into text, so the typed value is compared as a string
-                ' against numbers too.
-                If CStr(asheet.Cells(jjj, iii).value) = t Then
+                ' against numbers too. An empty answer, including Cancel, matches no cell.
+                If CStr(asheet.Cells(jjj, iii).value) = t AndAlso t <> "" Then
                     ' The whole sheet row is deleted, so cells outside the selection in that row
                     ' are removed too.
                     Globals.ThisAddIn.Application.Rows(jjj).Select

@@ -45,9 +45,8 @@ Partial Public Class Ribbon1
         ' checked. Going top-down would skip the row that moves into position i.
         For i = lastrow To selectedrange.Row Step -1
             For j = lastcell To selectedrange.Column Step -1
-                ' An empty answer, including Cancel, equals the text of a blank cell. Any row with
-                ' a blank cell in the range is then deleted.
-                If CStr(ws.Cells(i, j).value) = cval Then
+                ' An empty answer, including Cancel, matches no cell, so blank cells delete no row.
+                If CStr(ws.Cells(i, j).value) = cval AndAlso cval <> "" Then
                     Globals.ThisAddIn.Application.Rows(i).Select()
                     Globals.ThisAddIn.Application.ActiveWindow.Selection.Delete(XlDirection.xlUp)
                     numbdeletedrow = numbdeletedrow + 1
@@ -83,7 +82,7 @@ Partial Public Class Ribbon1
         cval = InputBox("Value to delete rows?", "Delete Rows")
         Globals.ThisAddIn.Application.Calculation = XlCalculation.xlCalculationManual
         Globals.ThisAddIn.Application.ScreenUpdating = False
-        For l = 1 To Globals.ThisAddIn.Application.ActiveWorkbook.Sheets.Count
+        For l = 1 To Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets.Count
             lastcell = 0
             fromcell = 0
             numbdeletedrows = 0
@@ -113,7 +112,8 @@ Partial Public Class Ribbon1
             wnd.ProgressBar1.Maximum = lastrow
             For i = lastrow To selectedrange.Row Step -1
                 For j = lastcell To selectedrange.Column Step -1
-                    If CStr(selectedrange.Worksheet.Cells(i, j).value) = cval Then
+                    ' An empty answer, including Cancel, matches no cell.
+                    If CStr(selectedrange.Worksheet.Cells(i, j).value) = cval AndAlso cval <> "" Then
                         Globals.ThisAddIn.Application.Rows(i).Select()
                         Globals.ThisAddIn.Application.ActiveWindow.Selection.Delete(XlDirection.xlUp)
                         Exit For
@@ -181,6 +181,7 @@ nxtsheet:
         On Error Resume Next
         Dim objFormcomments = New frmcomments
         objFormcomments.ShowDialog()
+        objFormcomments.Dispose()
     End Sub
 
     Private Sub btnsheetdeleteidenticalrows_Click(sender As Object, e As RibbonControlEventArgs) Handles btnsheetdeleteidenticalrows.Click

@@ -27,7 +27,7 @@ Partial Public Class Ribbon1
         Dim Column_End As Integer
         Dim Connections_Row_Count As Integer
         Dim Connections_Column_Count As Integer
-        For w = 1 To Globals.ThisAddIn.Application.ActiveWorkbook.Sheets.Count
+        For w = 1 To Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets.Count
             Row_End = 0
             Column_End = 0
             Connections_Row_Count = 0
@@ -123,12 +123,14 @@ continue0:
         On Error Resume Next
         Dim wnd As New frmmergecells()
         wnd.ShowDialog()
+        wnd.Dispose()
     End Sub
 
     Private Sub btnsplitcells_Click(sender As Object, e As RibbonControlEventArgs) Handles btnsplitcells.Click
         On Error Resume Next
         Dim wnd As New frmsplitcells()
         wnd.ShowDialog()
+        wnd.Dispose()
     End Sub
 
     Private Sub btnfilter_Click(sender As Object, e As RibbonControlEventArgs) Handles btnfilter.Click
@@ -158,6 +160,7 @@ continue0:
         On Error Resume Next
         Dim wnd As New frmchangecase()
         wnd.ShowDialog()
+        wnd.Dispose()
     End Sub
 
     Private Sub btnworkarea_Click(sender As Object, e As RibbonControlEventArgs) Handles btnworkarea.Click
@@ -199,36 +202,41 @@ continue0:
 
                 wnd.Show()
                 wnd.ProgressBar1.Maximum = .Rows.Count
-                For k = 1 To .Rows.Count
-                    If .Cells(k, 1).text Is Nothing Then
-                        'cell empty
-                    Else
-                        'cell contains a value
-                        Do
-                            ' Only the first column of the selection is scanned. A run grows
-                            ' downward while the text matches and is not empty. Cells inside a
-                            ' merged run read as empty text, so they never start a new run.
-                            If .Cells(k, 1).text = .Cells(k + Counter, 1).text And .Cells(k, 1).text <> "" And .Cells(k + Counter, 1).text <> "" Then
-                                ' Clearing the lower cell leaves only the top value, so the
-                                ' merge has no other data to drop.
-                                .Cells(k + Counter, 1).Value = ""
-                                c = ws.Range(.Cells(k, 1), .Cells(k + Counter, 1))
-                                c.Merge()
-                                Counter = Counter + 1
-                            Else
-                                Exit Do
-                            End If
-                        Loop
-                    End If
-                    Counter = 1
-                    wnd.ProgressBar1.Value += 1
-                    UpdatePBar()
-                Next
-                Globals.ThisAddIn.Application.Cursor = XlMousePointer.xlDefault
-                Globals.ThisAddIn.Application.Calculation = XlCalculation.xlCalculationAutomatic
-                Globals.ThisAddIn.Application.ScreenUpdating = True
-                wnd.Hide()
-                wnd.ProgressBar1.Value = 0
+                ' An error from Excel still passes through Finally, which gives Excel back.
+                Try
+                    For k = 1 To .Rows.Count
+                        If .Cells(k, 1).text Is Nothing Then
+                            'cell empty
+                        Else
+                            'cell contains a value
+                            Do
+                                ' Only the first column of the selection is scanned. A run grows
+                                ' downward while the text matches and is not empty, and stops at
+                                ' the selection's last row. Cells inside a merged run read as empty
+                                ' text, so they never start a new run.
+                                If k + Counter <= .Rows.Count And .Cells(k, 1).text = .Cells(k + Counter, 1).text And .Cells(k, 1).text <> "" And .Cells(k + Counter, 1).text <> "" Then
+                                    ' Clearing the lower cell leaves only the top value, so the
+                                    ' merge has no other data to drop.
+                                    .Cells(k + Counter, 1).Value = ""
+                                    c = ws.Range(.Cells(k, 1), .Cells(k + Counter, 1))
+                                    c.Merge()
+                                    Counter = Counter + 1
+                                Else
+                                    Exit Do
+                                End If
+                            Loop
+                        End If
+                        Counter = 1
+                        wnd.ProgressBar1.Value += 1
+                        UpdatePBar()
+                    Next
+                Finally
+                    Globals.ThisAddIn.Application.Cursor = XlMousePointer.xlDefault
+                    Globals.ThisAddIn.Application.Calculation = XlCalculation.xlCalculationAutomatic
+                    Globals.ThisAddIn.Application.ScreenUpdating = True
+                    wnd.Hide()
+                    wnd.ProgressBar1.Value = 0
+                End Try
             End With
         End With
     End Sub
@@ -257,6 +265,7 @@ continue0:
              wnd.ProgressBar1.Height / 2 - size.Height / 2
         gr.DrawString(txt, wnd.ProgressBar1.Font,
              Brushes.Black, x, y)
+        gr.Dispose()
     End Sub
 
     Private Sub btnsheetsname_Click(sender As Object, e As RibbonControlEventArgs) Handles btnsheetsname.Click
@@ -270,11 +279,11 @@ continue0:
         Globals.ThisAddIn.Application.Cursor = XlMousePointer.xlWait
         Globals.ThisAddIn.Application.Calculation = XlCalculation.xlCalculationManual
         Globals.ThisAddIn.Application.ScreenUpdating = False
-        Dim sheetnames(Globals.ThisAddIn.Application.ActiveWorkbook.Sheets.Count - 1) As String
+        Dim sheetnames(Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets.Count - 1) As String
         Dim i As Long
 
         ' Names are read before the index sheet is added, so the index does not list itself.
-        For i = 0 To Globals.ThisAddIn.Application.ActiveWorkbook.Sheets.Count - 1
+        For i = 0 To Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets.Count - 1
             sheetnames(i) = Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(i + 1).Name
         Next i
         ' The index sheet is inserted before the first sheet.
@@ -297,12 +306,14 @@ continue0:
         On Error Resume Next
         Dim wnd As New frmabout()
         wnd.ShowDialog()
+        wnd.Dispose()
     End Sub
 
     Private Sub btnregister_Click(sender As Object, e As RibbonControlEventArgs) Handles btnregister.Click
         On Error Resume Next
         Dim wnd As New frmregister()
         wnd.ShowDialog()
+        wnd.Dispose()
     End Sub
 
     Private Sub Ribbon1_Close(sender As Object, e As EventArgs) Handles Me.Close

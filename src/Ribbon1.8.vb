@@ -136,6 +136,7 @@ Partial Public Class Ribbon1
         On Error Resume Next
         Dim assistant As New frmcellcolorassistant
         assistant.ShowDialog()
+        assistant.Dispose()
     End Sub
 
     ''' <summary>
@@ -163,5 +164,6 @@ Partial Public Class Ribbon1
         On Error Resume Next
         Dim bak As New frmbackup
         bak.ShowDialog()
+        bak.Dispose()
     End Sub
 End Class

@@ -10,7 +10,7 @@ Public Class frmbackup
     Private Sub frmbackup_Load(sender As Object, e As EventArgs) Handles Me.Load
 
         On Error Resume Next
-        My.Computer.Registry.CurrentUser.CreateSubKey("Software" & "\" & "BCK")
+        My.Computer.Registry.CurrentUser.CreateSubKey("Software" & "\" & "BCK").Close()
 
 
         Dim regkey As Microsoft.Win32.RegistryKey
@@ -25,13 +25,14 @@ Public Class frmbackup
             Me.roff.Checked = My.Computer.Registry.GetValue("HKEY_CURRENT_USER" & "\" & "Software" & "\" & "BCK", "BKUPOFF", (True))
             Me.ralwaysbackup.Checked = My.Computer.Registry.GetValue("HKEY_CURRENT_USER" & "\" & "Software" & "\" & "BCK", "BKUPALLALWAYS", (False))
             Me.rbackuponce.Checked = My.Computer.Registry.GetValue("HKEY_CURRENT_USER" & "\" & "Software" & "\" & "BCK", "BKUPONCEONLY", (False))
+            regsubkey.Close()
         End If
 
     End Sub
 
     Private Sub btnok_Click(sender As Object, e As EventArgs) Handles btnok.Click
         On Error Resume Next
-        My.Computer.Registry.CurrentUser.CreateSubKey("Software" & "\" & "BCK")
+        My.Computer.Registry.CurrentUser.CreateSubKey("Software" & "\" & "BCK").Close()
         ' Booleans are stored as "True" or "False" strings.
         My.Computer.Registry.SetValue("HKEY_CURRENT_USER" & "\" & "Software" & "\" & "BCK", "BKUPALLALWAYS", Me.ralwaysbackup.Checked)
         My.Computer.Registry.SetValue("HKEY_CURRENT_USER" & "\" & "Software" & "\" & "BCK", "BKUPONCEONLY", Me.rbackuponce.Checked)
@@ -42,7 +43,7 @@ Public Class frmbackup
             If Globals.ThisAddIn.Application.ActiveWorkbook.Path <> "" Then
                 Dim objfso As Object
                 objfso = CreateObject("scripting.filesystemobject")
-                Dim filenam As String = objfso.getbasename(Globals.ThisAddIn.Application.ActiveWorkbook.Name) & " " & Format(Now(), "ddMMMyyyy hhmmss")
+                Dim filenam As String = objfso.getbasename(Globals.ThisAddIn.Application.ActiveWorkbook.Name) & " " & Format(Now(), "ddMMMyyyy HHmmss")
                 ' SaveAs makes the timestamped copy the open workbook, and passing FileFormat
                 ' keeps the original file type.
                 Globals.ThisAddIn.Application.ActiveWorkbook.SaveAs(Globals.ThisAddIn.Application.ActiveWorkbook.Path & "\" & filenam, Globals.ThisAddIn.Application.ActiveWorkbook.FileFormat)

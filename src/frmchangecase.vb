@@ -83,15 +83,20 @@ Public Class frmchangecase
 
                 End If
                 ' Selections of 1,000,000 cells or more are refused, so a selection of exactly
-                ' 1,000,000 is refused too. The empty check above it has no effect.
+                ' 1,000,000 is refused too. The empty check above it has no effect. Calculation and
+                ' screen updating were already changed, so every exit gives them back with the cursor.
                 If Globals.ThisAddIn.Application.Selection.rows.count * Globals.ThisAddIn.Application.Selection.columns.count >= 1000000 Then
                     Globals.ThisAddIn.Application.Cursor = Microsoft.Office.Interop.Excel.XlMousePointer.xlDefault
+                    Globals.ThisAddIn.Application.Calculation = Microsoft.Office.Interop.Excel.XlCalculation.xlCalculationAutomatic
+                    Globals.ThisAddIn.Application.ScreenUpdating = True
                     MsgBox("Please select a smaller range", MsgBoxStyle.Critical, "Too much cells selected")
                     Exit Sub
                 End If
 
             Catch ex As Exception
                 Globals.ThisAddIn.Application.Cursor = Microsoft.Office.Interop.Excel.XlMousePointer.xlDefault
+                Globals.ThisAddIn.Application.Calculation = Microsoft.Office.Interop.Excel.XlCalculation.xlCalculationAutomatic
+                Globals.ThisAddIn.Application.ScreenUpdating = True
                 MsgBox("Please select a smaller range", MsgBoxStyle.Critical, "Too much cells selected")
                 Exit Sub
 
@@ -102,8 +107,9 @@ Public Class frmchangecase
             wnd.ProgressBar1.Maximum = Globals.ThisAddIn.Application.Selection.Cells.count
 
             For Each c In Globals.ThisAddIn.Application.Selection.Cells
-                ' Empty cells are left unchanged.
-                If c.value <> vbNullString Then
+                ' Empty cells and formula cells are left unchanged; CStr lets number cells be compared
+                ' with the empty string.
+                If CStr(c.value) <> vbNullString AndAlso Not c.HasFormula Then
                     c.value = UCase(c.value)
                 End If
                 ' Counts every cell, including empty ones that were skipped, so the bar ends
@@ -129,12 +135,16 @@ Public Class frmchangecase
                 End If
                 If Globals.ThisAddIn.Application.Selection.rows.count * Globals.ThisAddIn.Application.Selection.columns.count >= 1000000 Then
                     Globals.ThisAddIn.Application.Cursor = Microsoft.Office.Interop.Excel.XlMousePointer.xlDefault
+                    Globals.ThisAddIn.Application.Calculation = Microsoft.Office.Interop.Excel.XlCalculation.xlCalculationAutomatic
+                    Globals.ThisAddIn.Application.ScreenUpdating = True
                     MsgBox("Please select a smaller range", MsgBoxStyle.Critical, "Too much cells selected")
                     Exit Sub
                 End If
 
             Catch ex As Exception
                 Globals.ThisAddIn.Application.Cursor = Microsoft.Office.Interop.Excel.XlMousePointer.xlDefault
+                Globals.ThisAddIn.Application.Calculation = Microsoft.Office.Interop.Excel.XlCalculation.xlCalculationAutomatic
+                Globals.ThisAddIn.Application.ScreenUpdating = True
                 MsgBox("Please select a smaller range", MsgBoxStyle.Critical, "Too much cells selected")
 
                 Exit Sub
@@ -144,7 +154,7 @@ Public Class frmchangecase
             wnd.ProgressBar1.Maximum = Globals.ThisAddIn.Application.Selection.Cells.count
 
             For Each c In Globals.ThisAddIn.Application.Selection.Cells
-                If c.value <> vbNullString Then
+                If CStr(c.value) <> vbNullString AndAlso Not c.HasFormula Then
                     c.value = LCase(c.value)
                 End If
                 wnd.ProgressBar1.Value += 1
@@ -165,12 +175,16 @@ Public Class frmchangecase
                 End If
                 If Globals.ThisAddIn.Application.Selection.rows.count * Globals.ThisAddIn.Application.Selection.columns.count >= 1000000 Then
                     Globals.ThisAddIn.Application.Cursor = Microsoft.Office.Interop.Excel.XlMousePointer.xlDefault
+                    Globals.ThisAddIn.Application.Calculation = Microsoft.Office.Interop.Excel.XlCalculation.xlCalculationAutomatic
+                    Globals.ThisAddIn.Application.ScreenUpdating = True
                     MsgBox("Please select a smaller range", MsgBoxStyle.Critical, "Too much cells selected")
                     Exit Sub
                 End If
 
             Catch ex As Exception
                 Globals.ThisAddIn.Application.Cursor = Microsoft.Office.Interop.Excel.XlMousePointer.xlDefault
+                Globals.ThisAddIn.Application.Calculation = Microsoft.Office.Interop.Excel.XlCalculation.xlCalculationAutomatic
+                Globals.ThisAddIn.Application.ScreenUpdating = True
                 MsgBox("Please select a smaller range", MsgBoxStyle.Critical, "Too much cells selected")
 
                 Exit Sub
@@ -180,7 +194,7 @@ Public Class frmchangecase
             wnd.ProgressBar1.Maximum = Globals.ThisAddIn.Application.Selection.Cells.count
 
             For Each c In Globals.ThisAddIn.Application.Selection.Cells
-                If c.value <> vbNullString Then
+                If CStr(c.value) <> vbNullString AndAlso Not c.HasFormula Then
                     ' Calls Excel's PROPER worksheet function through late binding, so each word
                     ' starts with a capital and its other letters become lower case.
                     c.value = CObj(Globals.ThisAddIn.Application).Proper(c.value)
@@ -203,12 +217,16 @@ Public Class frmchangecase
                 End If
                 If Globals.ThisAddIn.Application.Selection.rows.count * Globals.ThisAddIn.Application.Selection.columns.count >= 1000000 Then
                     Globals.ThisAddIn.Application.Cursor = Microsoft.Office.Interop.Excel.XlMousePointer.xlDefault
+                    Globals.ThisAddIn.Application.Calculation = Microsoft.Office.Interop.Excel.XlCalculation.xlCalculationAutomatic
+                    Globals.ThisAddIn.Application.ScreenUpdating = True
                     MsgBox("Please select a smaller range", MsgBoxStyle.Critical, "Too much cells selected")
                     Exit Sub
                 End If
 
             Catch ex As Exception
                 Globals.ThisAddIn.Application.Cursor = Microsoft.Office.Interop.Excel.XlMousePointer.xlDefault
+                Globals.ThisAddIn.Application.Calculation = Microsoft.Office.Interop.Excel.XlCalculation.xlCalculationAutomatic
+                Globals.ThisAddIn.Application.ScreenUpdating = True
                 MsgBox("Please select a smaller range", MsgBoxStyle.Critical, "Too much cells selected")
 
                 Exit Sub
@@ -217,7 +235,7 @@ Public Class frmchangecase
             wnd.ProgressBar1.Maximum = Globals.ThisAddIn.Application.Selection.Cells.count
 
             For Each c In Globals.ThisAddIn.Application.Selection.Cells
-                If c.value <> vbNullString Then
+                If CStr(c.value) <> vbNullString AndAlso Not c.HasFormula Then
 
                     ' Upper-cases the first character and lower-cases the rest, so "hELLO World"
                     ' becomes "Hello world". A one-character cell takes Right(...,0), which adds
@@ -261,5 +279,6 @@ Public Class frmchangecase
         Dim x As Single = wnd.ProgressBar1.Width / 2 - siz.Width / 2
         Dim y As Single = wnd.ProgressBar1.Height / 2 - siz.Height / 2
         gr.DrawString(wPctDone, wnd.ProgressBar1.Font, Brushes.Black, x, y)
+        gr.Dispose()
     End Sub
 End Class

@@ -6,6 +6,8 @@ Partial Class frmcomments
     <System.Diagnostics.DebuggerNonUserCode()> _
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
         Try
+            ' The progress window is this form's own, so it goes with it.
+            If disposing Then wnd.Dispose()
             If disposing AndAlso components IsNot Nothing Then
                 components.Dispose()
             End If

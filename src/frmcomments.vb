@@ -291,9 +291,11 @@ Public Class frmcomments
                 For i = 1 To rng.Cells.Count
                     If rng(i).value Is Nothing Then
                     Else
-                        ' Row i + 1 leaves the header row free. SelectedIndex + 1 turns the list
-                        ' position into a column number, because the list starts at column A.
-                        ws.Cells(i + 1, ccolumnindex.SelectedIndex + 1).addcomment(CStr(rng(i).value))
+                        ' The comment goes in the row of its own cell. SelectedIndex + 1 turns the list
+                        ' position into a column number, because the list starts at column A. A
+                        ' comment already there, as after an earlier run, is replaced.
+                        ws.Cells(rng(i).Row, ccolumnindex.SelectedIndex + 1).ClearComments()
+                        ws.Cells(rng(i).Row, ccolumnindex.SelectedIndex + 1).addcomment(CStr(rng(i).value))
                     End If
                     wnd.ProgressBar1.Value += 1
                     Call UpdatePBar()
@@ -352,9 +354,12 @@ Public Class frmcomments
             Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(ws.Name).cells(1, 1).value = "Sheet Name"
             Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(ws.Name).cells(1, 2).value = "Cell Text"
             Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(ws.Name).cells(1, 3).value = "Comment"
-            For i = 1 To Globals.ThisAddIn.Application.ActiveWorkbook.Sheets.Count
-                Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(i).Name).select
-                Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(i).Name).UsedRange.Select()
+            For i = 1 To Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets.Count
+                ' A hidden sheet cannot be selected; its comments are listed all the same.
+                If Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(i).Visible = Excel.XlSheetVisibility.xlSheetVisible Then
+                    Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(i).Name).select
+                    Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(i).Name).UsedRange.Select()
+                End If
                 ' A sheet whose used range exceeds 1,000,000 cells is skipped with a message, and
                 ' the other sheets are still listed.
                 If Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(i).Name).UsedRange.Count <= 1000000 Then
@@ -450,6 +455,7 @@ oldhandler:
         x = wnd.ProgressBar1.Width / 2 - stringSize.Width / 2
         y = wnd.ProgressBar1.Height / 2 - stringSize.Height / 2
         g.DrawString(s, wnd.ProgressBar1.Font, Brushes.Black, x, y)
+        g.Dispose()
 
     End Sub
 End Class

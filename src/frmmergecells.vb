@@ -43,50 +43,57 @@ Public Class frmmergecells
             Globals.ThisAddIn.Application.Calculation = Excel.XlCalculation.xlCalculationManual
 
             Globals.ThisAddIn.Application.ScreenUpdating = False
+            ' An error from Excel, for example on a protected sheet, still passes through Finally,
+            ' which gives Excel back.
+            Try
 
-            Dim ic As Long
-            Dim fc As String = ""
-            Dim lc As Long = 1
-            wnd.Show()
-            ' Maximum equals the number of steps, so Value reaches exactly Maximum after the last
-            ' cell.
-            wnd.ProgressBar1.Maximum = rng.Cells.Count
-            For ic = 1 To rng.Cells.Count
-                ' A single index walks the range across each row, then down. In a 2x3 range, ic =
-                ' 4 is row 2, column 1.
-                If rng(ic).text Is Nothing Then
+                Dim ic As Long
+                Dim fc As String = ""
+                Dim lc As Long = 1
+                wnd.Show()
+                ' Maximum equals the number of steps, so Value reaches exactly Maximum after the last
+                ' cell.
+                wnd.ProgressBar1.Maximum = rng.Cells.Count
+                For ic = 1 To rng.Cells.Count
+                    ' A single index walks the range across each row, then down. In a 2x3 range, ic =
+                    ' 4 is row 2, column 1.
+                    ' An empty cell adds neither text nor separator.
+                    If rng(ic).text = "" Then
 
-                ElseIf (ic) <> (rng.Cells.Count) Then
-                    fc = fc & rng(ic).text & txtseparate.Text 'split char;text for every cell
-                Else
-                    ' The last cell gets no trailing separator.
-                    fc = fc & rng(ic).text
+                    ElseIf (ic) <> (rng.Cells.Count) Then
+                        fc = fc & rng(ic).text & txtseparate.Text 'split char;text for every cell
+                    Else
+                        ' The last cell gets no trailing separator.
+                        fc = fc & rng(ic).text
+                    End If
+                    ' This ends as the column of the last cell, which is the rightmost one. The result
+                    ' goes into a new column just right of it.
+                    lc = rng(ic).Column
+                    wnd.ProgressBar1.Value += 1
+                    UpdatePBar()
+                Next
+
+                If chkclearcontents.Checked = True Then
+                    rng.Clear()
                 End If
-                ' This ends as the column of the last cell, which is the rightmost one. The result
-                ' goes into a new column just right of it.
-                lc = rng(ic).Column
-                wnd.ProgressBar1.Value += 1
-                UpdatePBar()
-            Next
 
-            If chkclearcontents.Checked = True Then
-                rng.Clear()
-            End If
+                If fc <> "" Then
+                    ' The column is inserted to the right of the selection, so the range that was just
+                    ' cleared does not shift.
+                    curSheet.Columns(lc + 1).Insert(Excel.Constants.xlRight)
+                    ' The merged text is written in the new column, beside the selection's first row.
+                    curSheet.Cells(rng.Row, lc + 1).value = fc
+                Else
+                    MsgBox("Nothing to merge", vbCritical, "Select Cells")
+                End If
 
-            If fc <> "" Then
-                ' The column is inserted to the right of the selection, so the range that was just
-                ' cleared does not shift.
-                curSheet.Columns(lc + 1).Insert(Excel.Constants.xlRight)
-                ' The merged text is always written to row 2 of the new column.
-                curSheet.Cells(2, lc + 1).value = fc
-            Else
-                MsgBox("Nothing to merge", vbCritical, "Select Cells")
-            End If
-
-            Globals.ThisAddIn.Application.Calculation = Excel.XlCalculation.xlCalculationAutomatic
-            Globals.ThisAddIn.Application.ScreenUpdating = True
-            wnd.Hide()
-            wnd.ProgressBar1.Value = 0
+            Finally
+                Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlDefault
+                Globals.ThisAddIn.Application.Calculation = Excel.XlCalculation.xlCalculationAutomatic
+                Globals.ThisAddIn.Application.ScreenUpdating = True
+                wnd.Hide()
+                wnd.ProgressBar1.Value = 0
+            End Try
         End If
 
         If cmergetype.Text = "Columns" Then
@@ -126,61 +133,67 @@ Public Class frmmergecells
             Globals.ThisAddIn.Application.Calculation = Excel.XlCalculation.xlCalculationManual
 
             Globals.ThisAddIn.Application.ScreenUpdating = False
-            rc = rng.Rows.Count
-            fr = rng.Row
-            lr = fr + rc - 1
+            Try
+                rc = rng.Rows.Count
+                fr = rng.Row
+                lr = fr + rc - 1
 
-            cc = rng.Columns.Count
-            fc = rng.Column
-            lc = fc + cc - 1
+                cc = rng.Columns.Count
+                fc = rng.Column
+                lc = fc + cc - 1
 
-            Dim first As Long = rng.Cells(1, 1).row
-            ' txt is indexed by sheet row number, so its upper bound must reach the last selected
-            ' row. For a selection starting at row 5 with 3 rows, txt(8) is declared and rows 5 to
-            ' 7 are used.
-            Dim last As Long = rng.Cells(1, 1).row + rc
-            Dim txt(last) As String
-            wnd.Show()
-            wnd.ProgressBar1.Maximum = rc
-            For r = 1 To rc
-                For c = 1 To cc
+                Dim first As Long = rng.Cells(1, 1).row
+                ' txt is indexed by sheet row number, so its upper bound must reach the last selected
+                ' row. For a selection starting at row 5 with 3 rows, txt(8) is declared and rows 5 to
+                ' 7 are used.
+                Dim last As Long = rng.Cells(1, 1).row + rc
+                Dim txt(last) As String
+                wnd.Show()
+                wnd.ProgressBar1.Maximum = rc
+                For r = 1 To rc
+                    For c = 1 To cc
 
-                    If CStr(rng.Cells(r, c).value) Is Nothing Then
+                        If CStr(rng.Cells(r, c).value) Is Nothing Then
 
-                    ElseIf (c) <> (cc) Then
-                        txt(first - 1 + r) = txt(first - 1 + r) & rng.Cells(r, c).value & txtseparate.Text 'split char;text for every cell
-                    Else
-                        txt(first - 1 + r) = txt(first - 1 + r) & rng.Cells(r, c).value
-                    End If
-                    ' After the loops, ic and rr hold the column and row of the bottom-right cell.
-                    ic = rng.Cells(r, c).Column
-                    rr = rng.Cells(r, c).row
+                        ElseIf (c) <> (cc) Then
+                            txt(first - 1 + r) = txt(first - 1 + r) & rng.Cells(r, c).value & txtseparate.Text 'split char;text for every cell
+                        Else
+                            txt(first - 1 + r) = txt(first - 1 + r) & rng.Cells(r, c).value
+                        End If
+                        ' After the loops, ic and rr hold the column and row of the bottom-right cell.
+                        ic = rng.Cells(r, c).Column
+                        rr = rng.Cells(r, c).row
 
+                    Next
+                    wnd.ProgressBar1.Value += 1
+                    UpdatePBar()
                 Next
-                wnd.ProgressBar1.Value += 1
-                UpdatePBar()
-            Next
-            If chkclearcontents.Checked = True Then
-                rng.Clear()
-            End If
+                If chkclearcontents.Checked = True Then
+                    rng.Clear()
+                End If
 
 
-            If txt.Length >= 1 Then
-                curSheet.Columns(ic + 1).Insert(Excel.Constants.xlRight)
-                ' Every selected row gets its own string. A row with no values gets an empty one.
-                For r = first To rr
-                    curSheet.Cells(r, ic + 1).value = txt(r)
-                Next r
+                If String.Join("", txt) <> "" Then
+                    curSheet.Columns(ic + 1).Insert(Excel.Constants.xlRight)
+                    ' Every selected row gets its own string. A row with no values gets an empty one.
+                    For r = first To rr
+                        curSheet.Cells(r, ic + 1).value = txt(r)
+                    Next r
 
-            Else
-                MsgBox("Nothing to merge", vbCritical, "Select Cells")
-            End If
-            If txt.Length >= 1 Then
-                Array.Clear(txt, 0, txt.Length)
-            End If
+                Else
+                    MsgBox("Nothing to merge", vbCritical, "Select Cells")
+                End If
+                If txt.Length >= 1 Then
+                    Array.Clear(txt, 0, txt.Length)
+                End If
 
-            wnd.Hide()
-            wnd.ProgressBar1.Value = 0
+            Finally
+                Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlDefault
+                Globals.ThisAddIn.Application.Calculation = Excel.XlCalculation.xlCalculationAutomatic
+                Globals.ThisAddIn.Application.ScreenUpdating = True
+                wnd.Hide()
+                wnd.ProgressBar1.Value = 0
+            End Try
         End If
         If cmergetype.Text = "Rows" Then
 
@@ -221,58 +234,64 @@ Public Class frmmergecells
             Globals.ThisAddIn.Application.Calculation = Excel.XlCalculation.xlCalculationManual
 
             Globals.ThisAddIn.Application.ScreenUpdating = False
-            rc = rng.Rows.Count
-            fr = rng.Row
-            lr = fr + rc - 1
+            Try
+                rc = rng.Rows.Count
+                fr = rng.Row
+                lr = fr + rc - 1
 
-            cc = rng.Columns.Count
-            fc = rng.Column
-            lc = fc + cc - 1
+                cc = rng.Columns.Count
+                fc = rng.Column
+                lc = fc + cc - 1
 
-            Dim first As Long = rng.Cells(1, 1).column
-            ' This mirrors the Columns branch, with txt indexed by sheet column number.
-            Dim last As Long = rng.Cells(1, 1).column + cc
-            Dim txt(last) As String
-            wnd.Show()
-            wnd.ProgressBar1.Maximum = cc
-            For c = 1 To cc
-                For r = 1 To rc
+                Dim first As Long = rng.Cells(1, 1).column
+                ' This mirrors the Columns branch, with txt indexed by sheet column number.
+                Dim last As Long = rng.Cells(1, 1).column + cc
+                Dim txt(last) As String
+                wnd.Show()
+                wnd.ProgressBar1.Maximum = cc
+                For c = 1 To cc
+                    For r = 1 To rc
 
-                    If CStr(rng.Cells(r, c).value) Is Nothing Then
+                        If CStr(rng.Cells(r, c).value) Is Nothing Then
 
-                    ElseIf (r) <> (rc) Then
-                        txt(first - 1 + c) = txt(first - 1 + c) & rng.Cells(r, c).value & txtseparate.Text 'split char;text for every cell
-                    Else
-                        txt(first - 1 + c) = txt(first - 1 + c) & rng.Cells(r, c).value
-                    End If
+                        ElseIf (r) <> (rc) Then
+                            txt(first - 1 + c) = txt(first - 1 + c) & rng.Cells(r, c).value & txtseparate.Text 'split char;text for every cell
+                        Else
+                            txt(first - 1 + c) = txt(first - 1 + c) & rng.Cells(r, c).value
+                        End If
 
-                    ic = rng.Cells(r, c).Column
-                    rr = rng.Cells(r, c).row
+                        ic = rng.Cells(r, c).Column
+                        rr = rng.Cells(r, c).row
+                    Next
+                    wnd.ProgressBar1.Value += 1
+                    UpdatePBar()
                 Next
-                wnd.ProgressBar1.Value += 1
-                UpdatePBar()
-            Next
 
-            If chkclearcontents.Checked = True Then
-                rng.Clear()
-            End If
+                If chkclearcontents.Checked = True Then
+                    rng.Clear()
+                End If
 
-            If txt.Length >= 1 Then
-                ' The merged values go into a new row inserted directly below the last selected
-                ' row.
-                curSheet.Rows(rr + 1).Insert(Excel.Constants.xlBoth)
-                For r = first To ic
-                    curSheet.Cells(rr + 1, r).value = txt(r)
-                Next
-            Else
-                MsgBox("Nothing to merge", vbCritical, "Select Cells")
-            End If
-            If txt.Length >= 1 Then
-                Array.Clear(txt, 0, txt.Length)
-            End If
+                If String.Join("", txt) <> "" Then
+                    ' The merged values go into a new row inserted directly below the last selected
+                    ' row.
+                    curSheet.Rows(rr + 1).Insert(Excel.Constants.xlBoth)
+                    For r = first To ic
+                        curSheet.Cells(rr + 1, r).value = txt(r)
+                    Next
+                Else
+                    MsgBox("Nothing to merge", vbCritical, "Select Cells")
+                End If
+                If txt.Length >= 1 Then
+                    Array.Clear(txt, 0, txt.Length)
+                End If
 
-            wnd.Hide()
-            wnd.ProgressBar1.Value = 0
+            Finally
+                Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlDefault
+                Globals.ThisAddIn.Application.Calculation = Excel.XlCalculation.xlCalculationAutomatic
+                Globals.ThisAddIn.Application.ScreenUpdating = True
+                wnd.Hide()
+                wnd.ProgressBar1.Value = 0
+            End Try
         End If
         ' Every branch that completes ends here to restore the cursor, automatic calculation and
         ' screen updating.
@@ -301,5 +320,6 @@ Public Class frmmergecells
         Dim Y As Single = (wnd.ProgressBar1.Height / 2 - (size.Height / 2))
 
         gr.DrawString(drawString, wnd.ProgressBar1.Font, Brushes.Black, X, Y)
+        gr.Dispose()
     End Sub
 End Class

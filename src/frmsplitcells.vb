@@ -170,6 +170,7 @@ Public Class frmsplitcells
         Dim textYPos As Single = CSng(wnd.ProgressBar1.Height / 2 - (sizeOfText.Height / 2))
         'shows the text onto the progress bar
         g.DrawString(strPercentage, wnd.ProgressBar1.Font, Brushes.Black, textXPos, textYPos)
+        g.Dispose()
 
     End Sub
 End Class

@@ -45,8 +45,8 @@ Public Class frmworkarea
         'Making availalbe formula bar and status bar, even though not displayed by being turned off
         Globals.ThisAddIn.Application.DisplayFormulaBar = True
         Globals.ThisAddIn.Application.DisplayStatusBar = True
-        'Making available workbook tabs
-        Globals.ThisAddIn.Application.ActiveWindow.DisplayWorkbookTabs = True
+        'Making available workbook tabs, when a workbook window is open
+        If Globals.ThisAddIn.Application.ActiveWindow IsNot Nothing Then Globals.ThisAddIn.Application.ActiveWindow.DisplayWorkbookTabs = True
         ' Reached only when every setting above succeeds; an exception leaves the panel open.
         Close()
     End Sub

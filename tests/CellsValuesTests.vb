@@ -10,10 +10,21 @@ Public Class CellsValuesTests
 
     <Fact>
     Public Sub MergeCellsIntoOneWritesThemJoinedInANewColumn()
-        Dim ws = Book({"a", "b", "z"}, {"c", "d", "z"})
+        Dim ws = Book({"a", Nothing, "z"}, {"c", "d", "z"})
         ws.Range("A1:B2").Select()
         Click("btnmergecells", Merging("Cells into one", ",", False))
-        Assert.Equal({"a|b||z", "c|d|a,b,c,d|z"}, Shown(ws))
+        Assert.Equal({"a||a,c,d|z", "c|d||z"}, Shown(ws))
+    End Sub
+
+    <Fact>
+    Public Sub AMergeThatExcelRefusesStillGivesExcelBack()
+        Book({"'=a("}).Range("A1").Select()
+        Click("btnmergecells", Sub(f)
+                                   Find(Of ComboBox)(f, "cmergetype").Text = "Cells into one"
+                                   Assert.ThrowsAny(Of Exception)(Sub() Press("Merge")(f))
+                                   f.Close()
+                               End Sub)
+        AssertExcelGivenBack()
     End Sub
 
     <Fact>
@@ -43,11 +54,11 @@ Public Class CellsValuesTests
 
     <Fact>
     Public Sub MergeSameCellsMergesEachRunOfEqualText()
-        Dim ws = Book({"x"}, {"x"}, {"x"}, {"y"})
+        Dim ws = Book({"x"}, {"x"}, {"x"}, {"y"}, {"y"})
         ws.Range("A1:A4").Select()
         Click("btnmergesamecells")
         ws.Range("A3").Value = "hidden under the merge"
-        Assert.Equal({"x", "", "", "y"}, Shown(ws))
+        Assert.Equal({"x", "", "", "y", "y"}, Shown(ws))
     End Sub
 
     <Fact>

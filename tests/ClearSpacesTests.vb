@@ -31,6 +31,37 @@ Public Class ClearSpacesTests
         Assert.Equal(If(allSheets, cleared, "  a  b  "), ws2.Range("A1").Value)
     End Sub
 
+    ''' <summary>"007" typed as text has no space to lose, so no scope writes it back: it stays text, and only the
+    ''' cell below it is counted.</summary>
+    <Theory>
+    <InlineData("btnallsheetremovecellspaceleading")>
+    <InlineData("btnallsheetremovecellspacetrailing")>
+    <InlineData("btnallsheetremovecellspacebetweenchars")>
+    <InlineData("btnallsheetremovecellspaceextra")>
+    <InlineData("btnsheetremovecellspaceleading")>
+    <InlineData("btnsheetremovecellspacetrailing")>
+    <InlineData("btnsheetremovecellspacebetweenchars")>
+    <InlineData("btnsheetremovecellspaceextra")>
+    <InlineData("btnselectedremovecellspaceleading")>
+    <InlineData("btnselectedremovecellspacetrailing")>
+    <InlineData("btnselectedremovecellspacebetweenchars")>
+    <InlineData("btnselectedremovecellspaceextra")>
+    Public Sub TextWithoutSpacesIsNotWrittenBack(button As String)
+        Dim ws = Book({"'007"}, {" a "})
+        ws.Range("A1:A2").Select()
+        Dim quiet = button.StartsWith("btnallsheet") OrElse button = "btnselectedremovecellspacebetweenchars"
+        Click(button, If(quiet, New Action(Of Form)() {}, {Ok(Nothing)}))
+        Assert.Equal(CObj("007"), ws.Range("A1").Value)
+        If Not quiet Then Assert.EndsWith(": 1", Said.Last())
+    End Sub
+
+    <Fact>
+    Public Sub AWriteThatExcelRefusesStillGivesExcelBack()
+        Book({"'=a(  b"}).Range("A1").Select()
+        Assert.ThrowsAny(Of Exception)(Sub() Click("btnselectedremovecellspaceextra"))
+        AssertExcelGivenBack()
+    End Sub
+
     <Fact>
     Public Sub SelectionWithoutConstantsFindsNoCells()
         Dim ws = Book({"x"})

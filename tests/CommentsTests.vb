@@ -66,6 +66,11 @@ Public Class CommentsTests
         Click("btncommentsassistant", Choosing("chkconvertcelltocomments", Sub(f) Find(Of ComboBox)(f, "ccolumnindex").SelectedIndex = 1))
         Assert.Equal("x", ws.Range("B2").Comment.Text())
         Assert.Equal("y", ws.Range("B3").Comment.Text())
+        ws.Range("A3").Value = "y2"
+        ws.Range("A3").Select()
+        Click("btncommentsassistant", Choosing("chkconvertcelltocomments", Sub(f) Find(Of ComboBox)(f, "ccolumnindex").SelectedIndex = 1))
+        Assert.Equal("x", ws.Range("B2").Comment.Text())
+        Assert.Equal("y2", ws.Range("B3").Comment.Text())
     End Sub
 
     <Fact>
@@ -91,7 +96,9 @@ Public Class CommentsTests
     Public Sub ListAllSheetsCommentsOnANewSheet()
         Dim ws = Book({"a"}, {"b"})
         ws.Range("A2").AddComment("two")
-        CType(App.ActiveWorkbook.Worksheets(3), Excel.Worksheet).Range("C1").AddComment("three")
+        Dim ws3 As Excel.Worksheet = App.ActiveWorkbook.Worksheets(3)
+        ws3.Range("C1").AddComment("three")
+        ws3.Visible = Excel.XlSheetVisibility.xlSheetHidden
         Click("btncommentsassistant", Choosing("chkallsheetslistcomments"))
         Dim list As Excel.Worksheet = App.ActiveSheet
         Assert.Equal({"Sheet Name|Cell Text|Comment", "Sheet1|b|two", "Sheet3||three"}, Shown(list))

@@ -49,10 +49,16 @@ Public Class DeleteRowsTests
     End Sub
 
     <Fact>
-    Public Sub CancelledValueBoxLeavesAFullSheetAsItIs()
-        Dim ws = Book({"a", "1"}, {"x", "2"})
+    Public Sub CancelledOrEmptyValueDeletesNoRowInAnyScope()
+        Dim ws = Book({"a", "1"}, {"x", Nothing})
         Click("btnsheetdeletecustomvalue", Typed(Nothing), Ok(Nothing))
-        Assert.Equal({"a|1", "x|2"}, Shown(ws))
+        Assert.Equal({"a|1", "x|"}, Shown(ws))
+        Assert.Equal("Number of deleted rows: 0", Said.Last())
+        Click("btnallsheetdeletecustomvalue", Typed(""))
+        Assert.Equal({"a|1", "x|"}, Shown(ws))
+        ws.Range("A1:B2").Select()
+        Click("btnselecteddeletecustomvalue", Typed(Nothing), Ok(Nothing))
+        Assert.Equal({"a|1", "x|"}, Shown(ws))
         Assert.Equal("Number of deleted rows: 0", Said.Last())
     End Sub
 

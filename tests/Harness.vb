@@ -149,6 +149,15 @@ Public Module Harness
                End Sub
     End Function
 
+    ''' <summary>Excel as a job must leave it, even after a failure: automatic calculation, screen updating, the
+    ''' default cursor and no progress window.</summary>
+    Public Sub AssertExcelGivenBack()
+        Assert.Equal(Excel.XlCalculation.xlCalculationAutomatic, App.Calculation)
+        Assert.True(App.ScreenUpdating)
+        Assert.Equal(Excel.XlMousePointer.xlDefault, App.Cursor)
+        Assert.DoesNotContain(Application.OpenForms.Cast(Of Form)(), Function(f) f.Name = "frmprograsbar" AndAlso f.Visible)
+    End Sub
+
     Public Function AllControls(c As Control) As IEnumerable(Of Control)
         Return c.Controls.Cast(Of Control)().SelectMany(Function(x) {x}.Concat(AllControls(x)))
     End Function

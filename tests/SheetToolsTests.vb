@@ -24,13 +24,21 @@ Public Class SheetToolsTests
     <InlineData("chktoprpercase", "Hello World-X")>
     <InlineData("chkcapitalizeeachcell", "Hello world-x")>
     Public Sub ChangeCaseChangesEverySelectedCell(radio As String, expected As String)
-        Dim ws = Book({"hELLO wORLD-x"}, {"hELLO wORLD-x"}, {"hELLO wORLD-x"})
-        ws.Range("A1:A2").Select()
+        Dim ws = Book({"hELLO wORLD-x", 5}, {"hELLO wORLD-x", "=HYPERLINK(""#A1"",""aB"")"}, {"hELLO wORLD-x"})
+        ws.Range("A1:B2").Select()
         Click("btnchangecase", Sub(f)
                                    Find(Of RadioButton)(f, radio).Checked = True
                                    Press("Ok")(f)
                                End Sub)
-        Assert.Equal({expected, expected, "hELLO wORLD-x"}, Shown(ws))
+        Assert.Equal({expected & "|5", expected & "|aB", "hELLO wORLD-x|"}, Shown(ws))
+        Assert.True(ws.Range("B2").HasFormula)
+    End Sub
+
+    <Fact>
+    Public Sub ChangeCaseRefusesAWholeSheetAndGivesExcelBack()
+        Book({"a"}).Cells.Select()
+        Click("btnchangecase", Press("Ok"), Ok("Too much cells selected"), Press("Cancel"))
+        AssertExcelGivenBack()
     End Sub
 
     <Fact>

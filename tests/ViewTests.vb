@@ -56,5 +56,12 @@ Public Class WorkAreaTests
         Find(Of Button)(form, "btnworkareaorig").PerformClick()
         Assert.Equal({True, True, True, True}, {App.RibbonVisible, App.DisplayFormulaBar, App.DisplayStatusBar, App.ActiveWindow.DisplayWorkbookTabs})
         Assert.False(form.Visible)
+        ' With no workbook open, the panel still gives the bars back and closes.
+        Click("btnworkarea")
+        form = Application.OpenForms.Cast(Of Form)().Last(Function(f) f.Name = "frmworkarea")
+        App.ActiveWorkbook = Nothing
+        Find(Of Button)(form, "btnworkareaorig").PerformClick()
+        Assert.Equal({True, True, True}, {App.RibbonVisible, App.DisplayFormulaBar, App.DisplayStatusBar})
+        Assert.False(form.Visible)
     End Sub
 End Class

@@ -57,6 +57,11 @@ Namespace Microsoft.Office.Interop.Excel
         xlCommentAndIndicator = 1
     End Enum
 
+    Public Enum XlSheetVisibility
+        xlSheetHidden = 0
+        xlSheetVisible = -1
+    End Enum
+
     Public Enum XlFileFormat
         xlCSV = 6
         xlOpenXMLWorkbook = 51
@@ -361,7 +366,10 @@ Namespace Microsoft.Office.Interop.Excel
                             ElseIf cell.Formula IsNot Nothing Then
                                 fields.Add(Escape(cell.Formula))
                             Else
-                                fields.Add(Escape(Convert.ToString(cell.Value, CultureInfo.InvariantCulture)))
+                                Dim v = Convert.ToString(cell.Value, CultureInfo.InvariantCulture)
+                                ' Text that would read back as a number, a formula or an apostrophe keeps Excel's apostrophe.
+                                If TypeOf cell.Value Is String AndAlso (v.StartsWith("=") OrElse v.StartsWith("'") OrElse Not TypeOf Worksheet.Coerce(v) Is String) Then v = "'" & v
+                                fields.Add(Escape(v))
                             End If
                         Next
                         w.WriteLine(String.Join(ControlChars.Tab, fields))
@@ -454,6 +462,7 @@ Namespace Microsoft.Office.Interop.Excel
         Friend Sel As Range
         Private nameValue As String
         Public Property AutoFilterMode As Boolean
+        Public Property Visible As XlSheetVisibility = XlSheetVisibility.xlSheetVisible
 
         Friend Sub New(book As Workbook, name As String)
             Me.Book = book
@@ -524,6 +533,7 @@ Namespace Microsoft.Office.Interop.Excel
         End Function
 
         Public Sub [Select](Optional Replace As Object = Nothing)
+            If Visible <> XlSheetVisibility.xlSheetVisible Then Throw New COMException("Select method of Worksheet class failed")
             Book.ActiveSheet = Me
             Book.App.ActiveWorkbook = Book
             Touch()
@@ -573,7 +583,8 @@ Namespace Microsoft.Office.Interop.Excel
             Touch()
         End Sub
 
-        ''' <summary>Stores a value as Excel does when one is typed: "" empties the cell, text that reads as a number becomes a Double.</summary>
+        ''' <summary>Stores a value as Excel does when one is typed: "" empties the cell, text that reads as a number becomes a Double,
+        ''' and a leading apostrophe keeps the rest as text.</summary>
         Friend Sub SetValue(r As Integer, c As Integer, v As Object)
             Dim cell = MakeCell(r, c)
             cell.Formula = Nothing
@@ -585,6 +596,7 @@ Namespace Microsoft.Office.Interop.Excel
             Dim d As Double
             If TypeOf v Is String Then
                 If CStr(v) = "" Then Return Nothing
+                If CStr(v).StartsWith("'") Then Return CStr(v).Substring(1)
                 If Double.TryParse(CStr(v), NumberStyles.AllowLeadingSign Or NumberStyles.AllowDecimalPoint Or NumberStyles.AllowExponent, CultureInfo.InvariantCulture, d) Then Return d
                 Return v
             End If
@@ -840,6 +852,7 @@ Namespace Microsoft.Office.Interop.Excel
                 Return Sheet.ValueOf(Row, Column)
             End Get
             Set(v As Object)
+                If TypeOf v Is String AndAlso CStr(v).StartsWith("=") Then Formula = v : Return
                 ForEachCell(Sub(r, c) Sheet.SetValue(r, c, v))
             End Set
         End Property
@@ -851,6 +864,10 @@ Namespace Microsoft.Office.Interop.Excel
             End Get
             Set(v As Object)
                 Dim s = CStr(v)
+                ' Excel refuses a formula it cannot parse; here, one whose brackets or quotes do not pair.
+                If s.StartsWith("=") AndAlso (s.Count(Function(ch) ch = "("c) <> s.Count(Function(ch) ch = ")"c) OrElse s.Count(Function(ch) ch = """"c) Mod 2 = 1) Then
+                    Throw New COMException("Exception from HRESULT: 0x800A03EC")
+                End If
                 ForEachCell(Sub(r, c)
                                 If s.StartsWith("=") Then
                                     Dim cell = Sheet.MakeCell(r, c)
@@ -862,6 +879,13 @@ Namespace Microsoft.Office.Interop.Excel
                                 End If
                             End Sub)
             End Set
+        End Property
+
+        Public ReadOnly Property HasFormula As Object
+            Get
+                Dim cell = Sheet.GetCell(Row, Column)
+                Return cell IsNot Nothing AndAlso cell.Formula IsNot Nothing
+            End Get
         End Property
 
         ''' <summary>The shown text; for several cells, the text when all show the same, else Nothing.</summary>
@@ -982,16 +1006,18 @@ Namespace Microsoft.Office.Interop.Excel
             Return True
         End Function
 
-        ''' <summary>The cells that hold constants, or the empty cells within the used range; an error when none does.</summary>
+        ''' <summary>The cells that hold constants, or the empty cells within the used range; an error when none does.
+        ''' On a single cell, as in Excel, the search covers the sheet's used range.</summary>
         Public Function SpecialCells(Type As XlCellType, Optional Value As Object = Nothing) As Range
+            Dim within = If(Areas.Count = 1 AndAlso First.Size = 1, Sheet.UsedRange, Me)
             Dim found As New List(Of Rect)
             If Type = XlCellType.xlCellTypeConstants Then
-                For Each cell In UsedCells()
+                For Each cell In within.UsedCells()
                     If cell.Value IsNot Nothing AndAlso cell.Formula Is Nothing Then found.Add(New Rect(cell.Row, cell.Col, cell.Row, cell.Col))
                 Next
             ElseIf Type = XlCellType.xlCellTypeBlanks Then
                 Dim used = Sheet.UsedRect()
-                For Each a In Areas
+                For Each a In within.Areas
                     Dim x = If(used Is Nothing, Nothing, a.Intersect(used))
                     If x Is Nothing Then Continue For
                     For r = x.R1 To x.R2
@@ -1114,6 +1140,14 @@ Namespace Microsoft.Office.Interop.Excel
                 Return If(cell Is Nothing, Nothing, cell.Comment)
             End Get
         End Property
+
+        Public Sub ClearComments()
+            For Each a In Areas
+                For Each cell In Sheet.CellsIn(a).Where(Function(x) x.Comment IsNot Nothing).ToList()
+                    cell.Comment.Delete()
+                Next
+            Next
+        End Sub
 
         Public Function AddComment(Optional Text As Object = Nothing) As Comment
             Dim cell = Sheet.MakeCell(Row, Column)
