@@ -19,43 +19,43 @@ Partial Public Class Ribbon1
         Dim w As Long
         Dim Column As Integer
         Dim row As Integer
-        Dim ConnectionsColumn As Object
-        Dim SelectionMax As Range
+        Dim SortColumn As Object
+        Dim SelectedRange As Range
         Dim Row_Start As Integer
         Dim Column_Start As Integer
         Dim Row_End As Integer
         Dim Column_End As Integer
-        Dim Connections_Row_Count As Integer
-        Dim Connections_Column_Count As Integer
+        Dim Row_Count As Integer
+        Dim Column_Count As Integer
         For w = 1 To Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets.Count
             Row_End = 0
             Column_End = 0
-            Connections_Row_Count = 0
+            Row_Count = 0
             Row_Start = 0
-            Connections_Column_Count = 0
+            Column_Count = 0
             Column_Start = 0
             ' The sheet and its used range are selected because the sort below works on
             ' Application.Selection.
             Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(w).Name).select
             Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(w).Name).UsedRange.Select
 
-            SelectionMax = Globals.ThisAddIn.Application.ActiveWindow.Selection
+            SelectedRange = Globals.ThisAddIn.Application.ActiveWindow.Selection
 
-            Connections_Row_Count = SelectionMax.Rows.Count
-            Row_Start = SelectionMax.row
+            Row_Count = SelectedRange.Rows.Count
+            Row_Start = SelectedRange.row
 
-            Row_End = (Row_Start + Connections_Row_Count) - 1
+            Row_End = (Row_Start + Row_Count) - 1
 
-            Connections_Column_Count = SelectionMax.Columns.Count
-            Column_Start = SelectionMax.Column
+            Column_Count = SelectedRange.Columns.Count
+            Column_Start = SelectedRange.Column
 
-            Column_End = (Column_Start + Connections_Column_Count) - 1
+            Column_End = (Column_Start + Column_Count) - 1
             ' A sheet with more than 1,000,000 used cells is skipped with a message, and the
             ' loop goes on to the next sheet.
             If Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(w).Name).UsedRange.Count <= 1000000 Then
             Else
                 MsgBox("Please select a smaller range in sheet " & Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(w).Name, vbCritical, "Too much cells selected")
-                GoTo continue0
+                GoTo NextSheet
             End If
             ' Manual calculation and no screen updates keep the deletions fast. Both are
             ' restored only after every sheet has been processed.
@@ -64,18 +64,18 @@ Partial Public Class Ribbon1
             ' Excel's sort is stable, so sorting by each column from last to first leaves the
             ' rows ordered by column 1, then column 2, and so on. Identical rows therefore end
             ' up next to each other.
-            For ConnectionsColumn = Globals.ThisAddIn.Application.Selection.Columns.Count To 1 Step -1
-                Globals.ThisAddIn.Application.Selection.Sort(Key1:=Globals.ThisAddIn.Application.Selection.Columns.Item(ConnectionsColumn), Order1:=XlSortOrder.xlAscending, Header:=XlYesNoGuess.xlGuess, OrderCustom:=1, MatchCase:=False, Orientation:=XlSortOrientation.xlSortColumns, DataOption1:=XlSortDataOption.xlSortNormal)
+            For SortColumn = Globals.ThisAddIn.Application.Selection.Columns.Count To 1 Step -1
+                Globals.ThisAddIn.Application.Selection.Sort(Key1:=Globals.ThisAddIn.Application.Selection.Columns.Item(SortColumn), Order1:=XlSortOrder.xlAscending, Header:=XlYesNoGuess.xlGuess, OrderCustom:=1, MatchCase:=False, Orientation:=XlSortOrientation.xlSortColumns, DataOption1:=XlSortDataOption.xlSortNormal)
             Next
-            Connections_Row_Count = SelectionMax.Rows.Count
-            Row_Start = SelectionMax.row
+            Row_Count = SelectedRange.Rows.Count
+            Row_Start = SelectedRange.row
 
-            Row_End = (Row_Start + Connections_Row_Count) - 1
+            Row_End = (Row_Start + Row_Count) - 1
 
-            Connections_Column_Count = SelectionMax.Columns.Count
-            Column_Start = SelectionMax.Column
+            Column_Count = SelectedRange.Columns.Count
+            Column_Start = SelectedRange.Column
 
-            Column_End = (Column_Start + Connections_Column_Count) - 1
+            Column_End = (Column_Start + Column_Count) - 1
             wnd.Show()
             wnd.Text = Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(w).Name
             ' Value rises once per scanned row, so it reaches Maximum exactly when the used
@@ -90,7 +90,7 @@ Partial Public Class Ribbon1
                 For Column = Column_End To Column_Start Step -1
                     ' The first row has no row above to compare with.
                     If row > 1 Then
-                        If CStr(SelectionMax.Worksheet.Cells(row, Column).value) = CStr(SelectionMax.Worksheet.Cells(row - 1, Column).value) Then
+                        If CStr(SelectedRange.Worksheet.Cells(row, Column).value) = CStr(SelectedRange.Worksheet.Cells(row - 1, Column).value) Then
                             If Column = Column_Start Then
                                 Globals.ThisAddIn.Application.Rows(row).Select()
                                 Globals.ThisAddIn.Application.ActiveWindow.Selection.Delete(XlDirection.xlUp)
@@ -103,7 +103,7 @@ Partial Public Class Ribbon1
                 wnd.ProgressBar1.Value += 1
                 UpdatePBar()
             Next
-continue0:
+NextSheet:
             wnd.Hide()
             wnd.Text = "Please wait..."
             wnd.ProgressBar1.Value = 0
@@ -354,12 +354,12 @@ continue0:
 
     Public Sub RibbonButton_Click(sender As Object, e As EventArgs)
         On Error Resume Next
-        Array.Clear(split_buffer1, 0, split_buffer1.Length)
+        Array.Clear(format_fields, 0, format_fields.Length)
         ' The label holds the comma-separated style read from the registry at load. Fields 1
         ' to 8 are fill color, font name, font color, size, bold, underline, strikethrough and
         ' italic. Field 0 is not read here.
-        split_buffer1 = Split(sender.label, ",")
-        If split_buffer1.Length <= 0 Then
+        format_fields = Split(sender.label, ",")
+        If format_fields.Length <= 0 Then
             Exit Sub
         End If
         Dim myWs As Worksheet
@@ -377,25 +377,25 @@ continue0:
         ' Both forms are tried so that colors stored with or without a leading "#" are
         ' accepted. Under On Error Resume Next, the form that fails to parse is skipped and
         ' the other one takes effect.
-        newrange.Interior.Color = ColorTranslator.ToOle(ColorTranslator.FromHtml("#" & split_buffer1(1)))
+        newrange.Interior.Color = ColorTranslator.ToOle(ColorTranslator.FromHtml("#" & format_fields(1)))
 
-        newrange.Interior.Color = ColorTranslator.ToOle(ColorTranslator.FromHtml(split_buffer1(1)))
+        newrange.Interior.Color = ColorTranslator.ToOle(ColorTranslator.FromHtml(format_fields(1)))
 
         ' A missing or unparsable field only skips its own property, because On Error Resume
         ' Next continues with the next line.
-        newrange.Font.Name = split_buffer1(2)
-        newrange.Font.Color = ColorTranslator.ToOle(ColorTranslator.FromHtml("#" & split_buffer1(3)))
+        newrange.Font.Name = format_fields(2)
+        newrange.Font.Color = ColorTranslator.ToOle(ColorTranslator.FromHtml("#" & format_fields(3)))
 
-        newrange.Font.Color = ColorTranslator.ToOle(ColorTranslator.FromHtml(split_buffer1(3)))
+        newrange.Font.Color = ColorTranslator.ToOle(ColorTranslator.FromHtml(format_fields(3)))
 
-        newrange.Font.Size = split_buffer1(4)
-        newrange.Font.Bold = split_buffer1(5)
+        newrange.Font.Size = format_fields(4)
+        newrange.Font.Bold = format_fields(5)
 
-        newrange.Font.Underline = split_buffer1(6)
+        newrange.Font.Underline = format_fields(6)
 
-        newrange.Font.Strikethrough = split_buffer1(7)
+        newrange.Font.Strikethrough = format_fields(7)
 
-        newrange.Font.Italic = split_buffer1(8)
+        newrange.Font.Italic = format_fields(8)
         wnd.ProgressBar1.Value += 1
         UpdatePBar()
 

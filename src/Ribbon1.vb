@@ -26,9 +26,9 @@ Partial Public Class Ribbon1
     Public reg_completed As Integer
 
     ''' <summary>
-    ''' Upper bound 8 gives nine elements, indexes 0 through 8.
+    ''' The nine comma-separated fields of a custom format button's label, indexes 0 through 8.
     ''' </summary>
-    Dim split_buffer1(8) As String
+    Dim format_fields(8) As String
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Public Sub New(ByVal container As System.ComponentModel.IContainer)
