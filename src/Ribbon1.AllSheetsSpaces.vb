@@ -19,7 +19,7 @@ Partial Public Class Ribbon1
         Dim asheet As Worksheet = Globals.ThisAddIn.Application.ActiveSheet()
         ' The starting sheet name is kept because the loop selects every sheet; it is selected
         ' again once the loop ends.
-        Dim y As String = asheet.Name
+        Dim activeName As String = asheet.Name
         ' Manual calculation and no screen updating keep each cell write from recalculating or
         ' repainting; both are restored after the loop.
         Globals.ThisAddIn.Application.Calculation = Excel.XlCalculation.xlCalculationManual
@@ -58,7 +58,7 @@ Salta:
         Globals.ThisAddIn.Application.Cursor = XlMousePointer.xlDefault
         Globals.ThisAddIn.Application.Calculation = Excel.XlCalculation.xlCalculationAutomatic
         Globals.ThisAddIn.Application.ScreenUpdating = True
-        Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(y).select
+        Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(activeName).select
         wnd.Hide()
         wnd.Text = "Please wait..."
         wnd.ProgressBar1.Value = 0
@@ -74,7 +74,7 @@ Salta:
         On Error Resume Next
         Globals.ThisAddIn.Application.Cursor = XlMousePointer.xlWait
         Dim asheet As Worksheet = Globals.ThisAddIn.Application.ActiveSheet()
-        Dim y As String = asheet.Name
+        Dim activeName As String = asheet.Name
         Globals.ThisAddIn.Application.Calculation = Excel.XlCalculation.xlCalculationManual
         Globals.ThisAddIn.Application.ScreenUpdating = False
 
@@ -107,7 +107,7 @@ Salta:
         Globals.ThisAddIn.Application.Cursor = XlMousePointer.xlDefault
         Globals.ThisAddIn.Application.Calculation = Excel.XlCalculation.xlCalculationAutomatic
         Globals.ThisAddIn.Application.ScreenUpdating = True
-        Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(y).select
+        Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(activeName).select
         wnd.Hide()
         wnd.Text = "Please wait..."
         wnd.ProgressBar1.Value = 0
@@ -120,7 +120,7 @@ Salta:
         Dim cleaned As String
         Globals.ThisAddIn.Application.Cursor = XlMousePointer.xlWait
         Dim asheet As Worksheet = Globals.ThisAddIn.Application.ActiveSheet()
-        Dim y As String = asheet.Name
+        Dim activeName As String = asheet.Name
         Globals.ThisAddIn.Application.Calculation = Excel.XlCalculation.xlCalculationManual
         Globals.ThisAddIn.Application.ScreenUpdating = False
 
@@ -161,7 +161,7 @@ Salta:
         Globals.ThisAddIn.Application.Cursor = XlMousePointer.xlDefault
         Globals.ThisAddIn.Application.Calculation = Excel.XlCalculation.xlCalculationAutomatic
         Globals.ThisAddIn.Application.ScreenUpdating = True
-        Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(y).select
+        Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(activeName).select
         wnd.Hide()
         wnd.Text = "Please wait..."
         wnd.ProgressBar1.Value = 0
@@ -176,21 +176,21 @@ Salta:
         Dim asheet As Worksheet = Globals.ThisAddIn.Application.ActiveSheet
         ' The range is rebuilt from the selection address on the active sheet so the row and
         ' column bounds can be read from it.
-        Dim RR As Range = asheet.Range(Globals.ThisAddIn.Application.ActiveWindow.Selection.address)
+        Dim selectedrange As Range = asheet.Range(Globals.ThisAddIn.Application.ActiveWindow.Selection.address)
 
         Globals.ThisAddIn.Application.Cursor = XlMousePointer.xlWait
 
-        Dim j, i, jj, ii, cc, c As Integer
+        Dim rowcount, columncount, lastrow, firstrow, firstcolumn, lastcolumn As Integer
         Dim deletes As Integer
-        Dim t As String
+        Dim cval As String
 
         ' For a whole-sheet selection, 1048576 * 16384 is larger than Integer allows and the
         ' multiply throws; the Catch shows that case as too large as well.
         Try
-            If RR.Rows.Count * RR.Columns.Count <= 1000000 Then
+            If selectedrange.Rows.Count * selectedrange.Columns.Count <= 1000000 Then
 
             End If
-            If RR.Rows.Count * RR.Columns.Count >= 1000000 Then
+            If selectedrange.Rows.Count * selectedrange.Columns.Count >= 1000000 Then
                 Globals.ThisAddIn.Application.Cursor = XlMousePointer.xlDefault
                 MsgBox("Please select a smaller range", MsgBoxStyle.Critical, "Too much cells selected")
                 Exit Sub
@@ -206,28 +206,29 @@ Salta:
         ' exits leave them as the user had them.
         Globals.ThisAddIn.Application.Calculation = Excel.XlCalculation.xlCalculationManual
         Globals.ThisAddIn.Application.ScreenUpdating = False
-        t = InputBox("Value to delete rows?", "Delete Rows")
-        ' For a selection of B3:D7 this gives j=5, ii=3, jj=7, i=3, cc=2 and c=4.
-        j = RR.Rows.Count
-        ii = RR.Row
-        jj = ii + j - 1
-        i = RR.Columns.Count
-        cc = RR.Column
-        c = cc + i - 1
+        cval = InputBox("Value to delete rows?", "Delete Rows")
+        ' For a selection of B3:D7 this gives rowcount=5, firstrow=3, lastrow=7, columncount=3,
+        ' firstcolumn=2 and lastcolumn=4.
+        rowcount = selectedrange.Rows.Count
+        firstrow = selectedrange.Row
+        lastrow = firstrow + rowcount - 1
+        columncount = selectedrange.Columns.Count
+        firstcolumn = selectedrange.Column
+        lastcolumn = firstcolumn + columncount - 1
 
         wnd.Show()
-        wnd.ProgressBar1.Maximum = jj
+        wnd.ProgressBar1.Maximum = lastrow
 
         ' Rows are walked from bottom to top so that deleting a row, which shifts the rows below
         ' it up, never moves a row that has not been checked yet.
-        For jjj = jj To ii Step -1
-            For iii = c To cc Step -1
+        For i = lastrow To firstrow Step -1
+            For j = lastcolumn To firstcolumn Step -1
                 ' CStr turns each cell value into text, so the typed value is compared as a string
                 ' against numbers too. An empty answer, including Cancel, matches no cell.
-                If CStr(asheet.Cells(jjj, iii).value) = t AndAlso t <> "" Then
+                If CStr(asheet.Cells(i, j).value) = cval AndAlso cval <> "" Then
                     ' The whole sheet row is deleted, so cells outside the selection in that row
                     ' are removed too.
-                    Globals.ThisAddIn.Application.Rows(jjj).Select
+                    Globals.ThisAddIn.Application.Rows(i).Select
                     Globals.ThisAddIn.Application.ActiveWindow.Selection.Delete(XlDirection.xlUp)
                     deletes = deletes + 1
                     Exit For 'to go out of the loop to avoid deleting additional rows

@@ -14,7 +14,7 @@ Partial Public Class Ribbon1
         Globals.ThisAddIn.Application.Cursor = XlMousePointer.xlWait
         Dim ws As Excel.Worksheet = Globals.ThisAddIn.Application.ActiveSheet
         ws.UsedRange.Select()
-        Dim i, j, fromrow, lastrow, fromcell, lastcell, numbdeletedrow As Integer
+        Dim i, j, rowcount, lastrow, columncount, lastcolumn, numbdeletedrow As Integer
         ' The used range was just selected, so this range is the sheet's used range.
         Dim selectedrange As Excel.Range = ws.Range(Globals.ThisAddIn.Application.ActiveWindow.Selection.address)
         ' This counts cells, not rows. For example, 100 columns by 10,001 rows is over the limit.
@@ -31,11 +31,11 @@ Partial Public Class Ribbon1
         Dim cval As String
         cval = InputBox("Value to delete rows?", "Delete Rows")
         ' For a range B3:D10 there are 8 rows, so lastrow = 3 + 8 - 1 = 10. There are 3 columns,
-        ' so lastcell = 2 + 3 - 1 = 4.
-        fromrow = selectedrange.Rows.Count
-        lastrow = selectedrange.Row + fromrow - 1
-        fromcell = selectedrange.Columns.Count
-        lastcell = selectedrange.Column + fromcell - 1
+        ' so lastcolumn = 2 + 3 - 1 = 4.
+        rowcount = selectedrange.Rows.Count
+        lastrow = selectedrange.Row + rowcount - 1
+        columncount = selectedrange.Columns.Count
+        lastcolumn = selectedrange.Column + columncount - 1
 
         wnd.Show()
         ' The bar steps once per row, so it never passes lastrow.
@@ -44,7 +44,7 @@ Partial Public Class Ribbon1
         ' The loop runs bottom-up so that deleting row i only shifts rows that were already
         ' checked. Going top-down would skip the row that moves into position i.
         For i = lastrow To selectedrange.Row Step -1
-            For j = lastcell To selectedrange.Column Step -1
+            For j = lastcolumn To selectedrange.Column Step -1
                 ' An empty answer, including Cancel, matches no cell, so blank cells delete no row.
                 If CStr(ws.Cells(i, j).value) = cval AndAlso cval <> "" Then
                     Globals.ThisAddIn.Application.Rows(i).Select()
@@ -71,35 +71,30 @@ Partial Public Class Ribbon1
         On Error Resume Next
         Globals.ThisAddIn.Application.Cursor = XlMousePointer.xlWait
         Dim ws As Excel.Worksheet = Globals.ThisAddIn.Application.ActiveSheet
-        ' The brackets let the variable share its name with the CStr function.
-        Dim [cstr] As String
-        [cstr] = ws.Name
+        Dim activeName As String
+        activeName = ws.Name
         Dim i, j As Integer
         Dim l As Long
-        Dim toohighnumb, fromrow, lastrow, fromcell, lastcell, numbdeletedrows As Integer
+        Dim columncount, lastrow, lastcolumn, rowcount As Integer
         Dim selectedrange As Excel.Range
         Dim cval As String = ""
         cval = InputBox("Value to delete rows?", "Delete Rows")
         Globals.ThisAddIn.Application.Calculation = XlCalculation.xlCalculationManual
         Globals.ThisAddIn.Application.ScreenUpdating = False
         For l = 1 To Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets.Count
-            lastcell = 0
-            fromcell = 0
-            numbdeletedrows = 0
+            lastcolumn = 0
+            rowcount = 0
             lastrow = 0
-            fromrow = 0
-            toohighnumb = 0
+            columncount = 0
             ' ActiveWindow.Selection only reflects the active sheet, so each sheet is selected
             ' before its used range is read.
             Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets.Item(Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets.Item(l).Name).select
             Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets.Item(Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets.Item(l).Name).UsedRange.Select()
             selectedrange = Globals.ThisAddIn.Application.ActiveWindow.Selection
-            ' numbdeletedrows holds the row count and toohighnumb the column count here. Neither
-            ' one counts deletions.
-            numbdeletedrows = selectedrange.Rows.Count
-            lastrow = selectedrange.Row + numbdeletedrows - 1
-            toohighnumb = selectedrange.Columns.Count
-            lastcell = selectedrange.Column + toohighnumb - 1
+            rowcount = selectedrange.Rows.Count
+            lastrow = selectedrange.Row + rowcount - 1
+            columncount = selectedrange.Columns.Count
+            lastcolumn = selectedrange.Column + columncount - 1
             ' Sheets within the limit fall through. A larger sheet is skipped after the message,
             ' and the remaining sheets are still processed.
             If Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets.Item(Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets.Item(l).Name).UsedRange.Count <= 1000000 Then
@@ -111,7 +106,7 @@ Partial Public Class Ribbon1
             wnd.Text = Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets.Item(l).Name
             wnd.ProgressBar1.Maximum = lastrow
             For i = lastrow To selectedrange.Row Step -1
-                For j = lastcell To selectedrange.Column Step -1
+                For j = lastcolumn To selectedrange.Column Step -1
                     ' An empty answer, including Cancel, matches no cell.
                     If CStr(selectedrange.Worksheet.Cells(i, j).value) = cval AndAlso cval <> "" Then
                         Globals.ThisAddIn.Application.Rows(i).Select()
@@ -136,7 +131,7 @@ nxtsheet:
         wnd.Text = "Please wait..."
         wnd.ProgressBar1.Value = 0
         ' This selects again the sheet that was active before the run.
-        Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets.Item([cstr]).select
+        Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets.Item(activeName).select
     End Sub
 
     Private Sub btnrowtocolumn_Click(sender As Object, e As RibbonControlEventArgs) Handles btnrowtocolumn.Click
@@ -144,7 +139,7 @@ nxtsheet:
         Globals.ThisAddIn.Application.Cursor = XlMousePointer.xlWait
         Dim ws As Excel.Worksheet = Globals.ThisAddIn.Application.ActiveSheet
         Dim i As Long
-        Dim howunlargerange, firstrow As Integer
+        Dim columncount, firstrow As Integer
         Dim lstit As ListViewItem
         Dim strarray(2) As String
         Dim findrange As Excel.Range
@@ -153,14 +148,14 @@ nxtsheet:
         firstrow = findrange.Row
         ' This is the sheet's full column count. The loop stops earlier, at the first blank header
         ' in row 1.
-        howunlargerange = ws.Columns.Count
+        columncount = ws.Columns.Count
 
         Dim objForm = New frmrowtocol
         objForm.lvrowtocol.Clear()
         objForm.lvrowtocol.Columns.Add("Column Header", 200)
         objForm.lvrowtocol.Columns.Add("Row Cell", 350)
 
-        For i = 1 To howunlargerange
+        For i = 1 To columncount
             If CStr(ws.Cells(1, i).value) = "" Or IsNothing(CStr(ws.Cells(1, i).value)) Then Exit For
             'refreshing the temporary array with item to be added to the listview
             strarray(0) = ws.Cells(1, i).value
@@ -190,7 +185,7 @@ nxtsheet:
         Dim ws As Excel.Worksheet = Globals.ThisAddIn.Application.ActiveSheet
         ws.UsedRange.Select()
 
-        Dim i, j, fromrow, lastrow, fromcell, lastcell, numbdeletedrow As Integer
+        Dim i, j, rowcount, lastrow, columncount, lastcolumn, numbdeletedrow As Integer
         Dim selectedrange As Excel.Range = ws.Range(Globals.ThisAddIn.Application.ActiveWindow.Selection.address)
         If ws.UsedRange.count > 1000000 Then
             Globals.ThisAddIn.Application.Cursor = XlMousePointer.xlDefault
@@ -210,16 +205,16 @@ nxtsheet:
             MatchCase:=False, Orientation:=XlSortOrientation.xlSortColumns, DataOption1:=XlSortDataOption.xlSortNormal)
         Next
 
-        fromrow = selectedrange.Rows.Count
-        lastrow = selectedrange.Row + fromrow - 1
-        fromcell = selectedrange.Columns.Count
-        lastcell = selectedrange.Column + fromcell - 1
+        rowcount = selectedrange.Rows.Count
+        lastrow = selectedrange.Row + rowcount - 1
+        columncount = selectedrange.Columns.Count
+        lastcolumn = selectedrange.Column + columncount - 1
 
         wnd.Show()
         wnd.ProgressBar1.Maximum = lastrow
 
         For i = lastrow To selectedrange.Row Step -1
-            For j = lastcell To selectedrange.Column Step -1
+            For j = lastcolumn To selectedrange.Column Step -1
                 ' Row 1 has no row above it, so it is never compared.
                 If i > 1 Then
                     ' Cells are compared right to left with the row above, and the first

@@ -21,10 +21,10 @@ Partial Public Class Ribbon1
         ' includes SpecialCells when the sheet has no constant cells.
         On Error Resume Next
 
-        Dim dblDel As Integer = 0
+        Dim intDel As Integer = 0
         Dim MyWsht As Worksheet
         Dim cll As Range
-        Dim staring As String = ""
+        Dim celltext As String = ""
         Globals.ThisAddIn.Application.Cursor = XlMousePointer.xlWait
 
         MyWsht = Globals.ThisAddIn.Application.ActiveSheet
@@ -53,10 +53,10 @@ Partial Public Class Ribbon1
             ' Keeps the old text so the counter counts changed cells, not spaces. For example, "ab
             ' " becomes "ab" and adds 1, not 3. Only a changed cell is written back, so the others
             ' keep their text and type.
-            staring = cll.Value
+            celltext = cll.Value
             'If the trim changes the cell content then write it and increment counter
 
-            If (staring <> RTrim(staring)) Then cll.Value = RTrim(staring) : dblDel = dblDel + 1
+            If (celltext <> RTrim(celltext)) Then cll.Value = RTrim(celltext) : intDel = intDel + 1
             wnd.ProgressBar1.Value = wnd.ProgressBar1.Value + 1
             Call UpdatePBar()
         Next
@@ -68,7 +68,7 @@ Partial Public Class Ribbon1
         ' Resets the shared window so the next run starts from zero.
         wnd.ProgressBar1.Value = 0
 
-        MsgBox("Number of deleted spaces: " & dblDel)
+        MsgBox("Number of deleted spaces: " & intDel)
 
     End Sub
 
@@ -80,10 +80,10 @@ Partial Public Class Ribbon1
         ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles btnsheetremovecellspacebetweenchars.Click
 
         On Error Resume Next
-        Dim dblDel As Integer = 0
+        Dim intDel As Integer = 0
         Dim MyWsht As Worksheet
         Dim cll As Range
-        Dim staring As String = ""
+        Dim celltext As String = ""
         Globals.ThisAddIn.Application.Cursor = XlMousePointer.xlWait
 
         MyWsht = Globals.ThisAddIn.Application.ActiveSheet
@@ -102,10 +102,10 @@ Partial Public Class Ribbon1
         wnd.ProgressBar1.Maximum = Globals.ThisAddIn.Application.Selection.Cells.SpecialCells(XlCellType.xlCellTypeConstants).count
 
         For Each cll In Globals.ThisAddIn.Application.Selection.Cells.SpecialCells(XlCellType.xlCellTypeConstants)
-            staring = cll.Value
+            celltext = cll.Value
             ' Also removes spaces between words, so "a b c" becomes "abc".
             'If that changes the cell content then write it and increment counter
-            If (staring <> Replace(staring, " ", "")) Then cll.Value = Replace(staring, " ", "") : dblDel = dblDel + 1
+            If (celltext <> Replace(celltext, " ", "")) Then cll.Value = Replace(celltext, " ", "") : intDel = intDel + 1
             wnd.ProgressBar1.Value = wnd.ProgressBar1.Value + 1
             Call UpdatePBar()
         Next
@@ -116,7 +116,7 @@ Partial Public Class Ribbon1
         wnd.Hide()
         wnd.ProgressBar1.Value = 0
 
-        MsgBox("Number of deleted spaces: " & dblDel)
+        MsgBox("Number of deleted spaces: " & intDel)
 
     End Sub
 
@@ -128,10 +128,10 @@ Partial Public Class Ribbon1
 
         On Error Resume Next
 
-        Dim dblDel As Integer = 0
+        Dim intDel As Integer = 0
         Dim MyWsht As Worksheet
         Dim cll As Range
-        Dim staring As String = ""
+        Dim celltext As String = ""
         Dim cleaned As String = ""
         Globals.ThisAddIn.Application.Cursor = XlMousePointer.xlWait
 
@@ -151,18 +151,18 @@ Partial Public Class Ribbon1
         wnd.ProgressBar1.Maximum = Globals.ThisAddIn.Application.Selection.Cells.SpecialCells(XlCellType.xlCellTypeConstants).count
 
         For Each cll In Globals.ThisAddIn.Application.Selection.Cells.SpecialCells(XlCellType.xlCellTypeConstants)
-            staring = cll.Value
+            celltext = cll.Value
 
             ' Runs are replaced longest first, trimming before each pass. For example, seven
             ' spaces become three after the five-space pass, the four-space pass finds nothing,
             ' and the three-space pass leaves one.
-            cleaned = Globals.ThisAddIn.Application.WorksheetFunction.Substitute(Trim(staring), "     ", " ")
+            cleaned = Globals.ThisAddIn.Application.WorksheetFunction.Substitute(Trim(celltext), "     ", " ")
             cleaned = Globals.ThisAddIn.Application.WorksheetFunction.Substitute(Trim(cleaned), "    ", " ")
             cleaned = Globals.ThisAddIn.Application.WorksheetFunction.Substitute(Trim(cleaned), "   ", " ")
             cleaned = Globals.ThisAddIn.Application.WorksheetFunction.Substitute(Trim(cleaned), "  ", " ")
 
             'If the above changed the cell content then write it and increment counter
-            If (staring <> cleaned) Then cll.Value = cleaned : dblDel = dblDel + 1
+            If (celltext <> cleaned) Then cll.Value = cleaned : intDel = intDel + 1
 
             wnd.ProgressBar1.Value = wnd.ProgressBar1.Value + 1
             Call UpdatePBar()
@@ -174,7 +174,7 @@ Partial Public Class Ribbon1
         wnd.Hide()
         wnd.ProgressBar1.Value = 0
 
-        MsgBox("Number of deleted spaces: " & dblDel)
+        MsgBox("Number of deleted spaces: " & intDel)
 
     End Sub
 
