@@ -306,7 +306,7 @@ Public Class frmcomments
             Else
                 MsgBox("You must select a column to insert comments into", MsgBoxStyle.Critical, "Select Column")
                 ' Jumping past Me.Close keeps the dialog open so a column can still be picked.
-                GoTo oldhandler
+                GoTo resetcursor
             End If
 
         End If
@@ -326,11 +326,11 @@ Public Class frmcomments
                 ' 10% height. Example: 400 x 50 gives area 20000, then width 200 and height 20000
                 ' / 200 * 1.1 = 110.
                 If cmnt.Shape.Width > 300 Then
-                    Dim aread As Long
+                    Dim area As Long
                     ' Stored as Long, so the area is rounded to a whole number first.
-                    aread = cmnt.Shape.Width * cmnt.Shape.Height
+                    area = cmnt.Shape.Width * cmnt.Shape.Height
                     cmnt.Shape.Width = 200
-                    cmnt.Shape.Height = (aread / 200) * (1.1)
+                    cmnt.Shape.Height = (area / 200) * (1.1)
                 End If
                 wnd.ProgressBar1.Value += 1
                 Call UpdatePBar()
@@ -340,13 +340,9 @@ Public Class frmcomments
         End If
         If chkallsheetslistcomments.Checked = True Then
             Dim outputrow As Long
-            Dim xscurrentname As String
             Dim ws As Excel.Worksheet
-            Dim currentws As Excel.Worksheet
             Dim i As Long
             Dim cmnt As Excel.Comment
-            currentws = Globals.ThisAddIn.Application.ActiveSheet
-            xscurrentname = currentws.Name
             outputrow = 2
             ' The list sheet is added before the first sheet, so the loop below also visits it. It
             ' holds no comments yet.
@@ -400,7 +396,7 @@ nextsheet:      wnd.Hide()
 
 ' The normal path closes the form and then falls through here. The missing-column path jumps here
 ' without closing.
-oldhandler:
+resetcursor:
         Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlDefault
     End Sub
     ''' <summary>
@@ -417,7 +413,7 @@ oldhandler:
             colLetter = Chr(65 + modnum) & colLetter
             ' Subtracting modnum before dividing keeps exact multiples of 26 from gaining an extra
             ' letter. For 26: (26 - 25) \ 26 = 0.
-            div = CInt((div - modnum) \ 26)
+            div = (div - modnum) \ 26
         End While
 
         Return colLetter

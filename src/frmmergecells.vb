@@ -100,10 +100,6 @@ Public Class frmmergecells
             Dim ic As Long = 1
             Dim r As Long
             Dim c As Long
-            Dim fr As Long
-            Dim lr As Long
-            Dim fc As Long
-            Dim lc As Long
             Dim cc As Long
             Dim rc As Long
             Dim rr As Long
@@ -135,12 +131,7 @@ Public Class frmmergecells
             Globals.ThisAddIn.Application.ScreenUpdating = False
             Try
                 rc = rng.Rows.Count
-                fr = rng.Row
-                lr = fr + rc - 1
-
                 cc = rng.Columns.Count
-                fc = rng.Column
-                lc = fc + cc - 1
 
                 Dim first As Long = rng.Cells(1, 1).row
                 ' txt is indexed by sheet row number, so its upper bound must reach the last selected
@@ -200,10 +191,6 @@ Public Class frmmergecells
             Dim ic As Long = 1
             Dim r As Long
             Dim c As Long
-            Dim fr As Long
-            Dim lr As Long
-            Dim fc As Long
-            Dim lc As Long
             Dim cc As Long
             Dim rc As Long
             Dim rr As Long
@@ -236,12 +223,7 @@ Public Class frmmergecells
             Globals.ThisAddIn.Application.ScreenUpdating = False
             Try
                 rc = rng.Rows.Count
-                fr = rng.Row
-                lr = fr + rc - 1
-
                 cc = rng.Columns.Count
-                fc = rng.Column
-                lc = fc + cc - 1
 
                 Dim first As Long = rng.Cells(1, 1).column
                 ' This mirrors the Columns branch, with txt indexed by sheet column number.

@@ -8,7 +8,7 @@ Public Class frmsplitcells
 
     Private Sub btnsplit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnsplit.Click
         If rsplitby.Checked = True Then
-            Dim wks As Excel.Worksheet = CType(Globals.ThisAddIn.Application.ActiveSheet, Excel.Worksheet) 'obtain current worksheet object
+            Dim wks As Excel.Worksheet = Globals.ThisAddIn.Application.ActiveSheet 'obtain current worksheet object
             Dim rng As Excel.Range = wks.Range(Globals.ThisAddIn.Application.ActiveWindow.Selection.address) 'get selected range
             Try
                 If rng.Rows.Count * rng.Columns.Count <= 1000000 Then
@@ -37,7 +37,6 @@ Public Class frmsplitcells
             Dim noc As Integer = 0
             Dim words() As String
             Dim word As String = ""
-            Dim i As Long = 1
             Dim x As Integer
             wnd.Show()
             ' One step per row, so the bar reaches its maximum on the last row.
@@ -92,7 +91,7 @@ Public Class frmsplitcells
             Me.Close()
         End If
         If rfirstandlast.Checked = True Then
-            Dim wks As Excel.Worksheet = CType(Globals.ThisAddIn.Application.ActiveSheet, Excel.Worksheet) 'obtain current worksheet object
+            Dim wks As Excel.Worksheet = Globals.ThisAddIn.Application.ActiveSheet 'obtain current worksheet object
             Dim rng As Excel.Range = wks.Range(Globals.ThisAddIn.Application.ActiveWindow.Selection.address) 'get selected range
             Try
                 If rng.Rows.Count * rng.Columns.Count <= 1000000 Then
@@ -115,7 +114,6 @@ Public Class frmsplitcells
             Dim noc As Integer = 0
             Dim words() As String
             Dim word As String = ""
-            Dim i As Long = 1
             wnd.Show()
             wnd.ProgressBar1.Maximum = rng.Rows.Count
             For c As Long = 1 To rng.Rows.Count
@@ -165,9 +163,9 @@ Public Class frmsplitcells
         'get how much space the string will take
         Dim sizeOfText As SizeF = g.MeasureString(strPercentage, wnd.ProgressBar1.Font, wnd.ProgressBar1.Width)
         'position of X,Y will shows the text
-        Dim textXPos As Single = CSng(wnd.ProgressBar1.Width / 2 - (sizeOfText.Width / 2))
+        Dim textXPos As Single = wnd.ProgressBar1.Width / 2 - (sizeOfText.Width / 2)
         ' Centres the text. For example, 1 of 3 rows shows "33%".
-        Dim textYPos As Single = CSng(wnd.ProgressBar1.Height / 2 - (sizeOfText.Height / 2))
+        Dim textYPos As Single = wnd.ProgressBar1.Height / 2 - (sizeOfText.Height / 2)
         'shows the text onto the progress bar
         g.DrawString(strPercentage, wnd.ProgressBar1.Font, Brushes.Black, textXPos, textYPos)
         g.Dispose()

@@ -1,6 +1,6 @@
 Public Class frmworkarea
 
-    Dim a, b As Integer
+    Dim offsetx, offsety As Integer
     Dim newpoint As New Point
    
 
@@ -54,9 +54,9 @@ Public Class frmworkarea
 
     Private Sub frmworkarea_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown
         ' Cursor offset from the form's top-left corner in screen coordinates; e.g. cursor (1800,
-        ' 50) with form at (1750, 30) gives a=50, b=20.
-        a = MousePosition.X - Me.Location.X
-        b = MousePosition.Y - Me.Location.Y
+        ' 50) with form at (1750, 30) gives offsetx=50, offsety=20.
+        offsetx = MousePosition.X - Me.Location.X
+        offsety = MousePosition.Y - Me.Location.Y
     End Sub
 
     Private Sub frmworkarea_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.MouseHover
@@ -73,8 +73,8 @@ Public Class frmworkarea
             ' Subtracting the MouseDown offset keeps the grab point under the cursor while the
             ' left button is held.
             newpoint = MousePosition
-            newpoint.X = newpoint.X - a
-            newpoint.Y = newpoint.Y - b
+            newpoint.X = newpoint.X - offsetx
+            newpoint.Y = newpoint.Y - offsety
             Me.Location = newpoint
         End If
     End Sub
@@ -84,8 +84,8 @@ Public Class frmworkarea
     ''' repeats the form's logic.
     ''' </summary>
     Private Sub Label1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Label1.MouseDown
-        a = MousePosition.X - Me.Location.X
-        b = MousePosition.Y - Me.Location.Y
+        offsetx = MousePosition.X - Me.Location.X
+        offsety = MousePosition.Y - Me.Location.Y
     End Sub
 
     Private Sub Label1_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles Label1.MouseHover
@@ -99,8 +99,8 @@ Public Class frmworkarea
     Private Sub Label1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Label1.MouseMove
         If e.Button = Windows.Forms.MouseButtons.Left Then
             newpoint = MousePosition
-            newpoint.X = newpoint.X - a
-            newpoint.Y = newpoint.Y - b
+            newpoint.X = newpoint.X - offsetx
+            newpoint.Y = newpoint.Y - offsety
             Me.Location = newpoint
         End If
     End Sub
